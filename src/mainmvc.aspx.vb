@@ -1,0 +1,11 @@
+''' <summary>
+''' Page with only a form and no code logic.
+''' </summary>
+Public Class mainmvc
+    Inherits System.Web.UI.Page
+
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+
+    End Sub
+
+End Class
