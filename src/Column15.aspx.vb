@@ -13,16 +13,6 @@ Partial Public Class pricepicking4
     Protected WithEvents SqlDataSource1 As Global.System.Web.UI.WebControls.SqlDataSource
     Protected WithEvents GridView3 As Global.System.Web.UI.WebControls.GridView
 
-    ''' <summary>
-    ''' Removes any parameter of the same name before adding, so the collection holds each name once
-    ''' and it carries the latest text box value on every postback.
-    ''' </summary>
-    Private Sub SetSelectParameter(name As String, value As String)
-        Dim p As Parameter = SqlDataSource1.SelectParameters(name)
-        If p IsNot Nothing Then SqlDataSource1.SelectParameters.Remove(p)
-        SqlDataSource1.SelectParameters.Add(name, value)
-    End Sub
-
     Public Sub obva()
 
         ' X軸 numbers the rows 1..n in date order, so chart points are evenly spaced even when

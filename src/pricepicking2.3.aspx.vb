@@ -4,7 +4,6 @@ Imports System.Web.UI.DataVisualization.Charting
 Imports System.Data.OleDb
 Imports System.Sql
 Imports System.EventArgs
-Imports System.String
 Imports Excel = Microsoft.Office.Interop.Excel
 Imports Word = Microsoft.Office.Interop.Word
 Imports System.Web.UI
@@ -180,19 +179,6 @@ order by X軸 asc"
         End If
         Return item.Value
     End Function
-
-    ''' <summary>
-    ''' Adds the parameter on the first call and only updates DefaultValue after that. Calling Add
-    ''' again with the same name would leave two entries under that name on repeated postbacks.
-    ''' </summary>
-    Private Sub SetSelectParameter(ByVal name As String, ByVal value As String)
-        Dim param As Parameter = SqlDataSource1.SelectParameters(name)
-        If param Is Nothing Then
-            SqlDataSource1.SelectParameters.Add(name, value)
-        Else
-            param.DefaultValue = value
-        End If
-    End Sub
 
     Sub 表格資料1()
         Dim ConStr As String = "Data Source=sqlhost.example;Initial Catalog=stockchangedate;Integrated Security=True"

@@ -1,0 +1,33 @@
+Public Class View_merage3
+    Public Property 股票名稱 As String
+    Public Property 股票代號 As Nullable(Of Integer)
+    Public Property 漲幅 As Nullable(Of Double)
+    Public Property 成交價 As Nullable(Of Double)
+    Public Property 總量 As Nullable(Of Double)
+    Public Property 均價黃金交叉次數 As Nullable(Of Double)
+    Public Property 均量黃金交叉次數 As Nullable(Of Double)
+    Public Property 三大法人黃金交叉次數 As Nullable(Of Double)
+    Public Property 外資黃金交叉次數 As Nullable(Of Double)
+    Public Property 投信黃金交叉次數 As Nullable(Of Double)
+    Public Property macd As Nullable(Of Double)
+    Public Property k9 As Nullable(Of Double)
+    Public Property d9 As Nullable(Of Double)
+    Public Property 集中度1日 As Nullable(Of Double)
+    Public Property 集中度5日 As Nullable(Of Double)
+    Public Property 集中度10日 As Nullable(Of Double)
+    Public Property 集中度20日 As Nullable(Of Double)
+    Public Property 集中度60日 As Nullable(Of Double)
+    Public Property 投信 As Nullable(Of Double)
+    Public Property 外資 As Nullable(Of Double)
+    Public Property 投信10日合計 As Nullable(Of Double)
+    Public Property 外資10日合計 As Nullable(Of Double)
+    Public Property 大戶持股週增減 As Nullable(Of Double)
+    Public Property 券資比 As Nullable(Of Double)
+    Public Property 年成長最新 As Nullable(Of Double)
+    Public Property 累計營收年成長最新 As Nullable(Of Double)
+    Public Property 本益比預估 As Nullable(Of Double)
+    Public Property 產業分類 As String
+    Public Property 股本億 As Nullable(Of Double)
+    Public Property 日期 As Nullable(Of Integer)
+    Public Property 自動編號 As Integer
+End Class

@@ -1,0 +1,3 @@
+Public Class View_stockchangedate
+    Public Property 自動編號 As Integer
+End Class
