@@ -62,7 +62,7 @@ http {
 NGINX
 
 pids=()
-trap 'kill "${pids[@]}" 2>/dev/null; wait 2>/dev/null' EXIT INT TERM
+trap 'kill "${pids[@]}" 2>/dev/null || true; wait 2>/dev/null || true' EXIT INT TERM
 if [ -f stubs/SqlServer/bin/SqlServer.dll ]; then
     dotnet stubs/SqlServer/bin/SqlServer.dll --schema src/App_Data --data "${SQLSERVER_DATA:-stubs/SqlServer/data}" &
     pids+=($!)

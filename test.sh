@@ -8,7 +8,7 @@ export NTLM_USER_FILE="$root/stubs/SqlServer/ntlm_user"
 export WEB01_URL="http://127.0.0.1:${WEB01_PORT:-8080}/"
 ./start.sh > /tmp/web01-site.log 2>&1 &
 site=$!
-trap 'kill $site 2>/dev/null; wait $site 2>/dev/null; rm -rf "$SQLSERVER_DATA"' EXIT
+trap 'kill $site 2>/dev/null || true; wait $site 2>/dev/null || true; rm -rf "$SQLSERVER_DATA"' EXIT
 for i in $(seq 1 300); do
     curl -s -o /dev/null "${WEB01_URL}test.aspx" && break
     kill -0 $site 2>/dev/null || { cat /tmp/web01-site.log; exit 1; }
