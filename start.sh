@@ -19,7 +19,7 @@ fi
 grep -q 'sqlhost\.example' /etc/hosts || echo '127.0.0.1 db01.example dbhost.example dbserver.example sqlhost.example sqlserver.example stockdb.example' >> /etc/hosts
 
 dotnet build src/Web01.vbproj -nologo -v q
-[ -f stubs/SqlServer/SqlServer.vbproj ] && dotnet build stubs/SqlServer/SqlServer.vbproj -nologo -v q
+dotnet build stubs/SqlServer/SqlServer.vbproj -nologo -v q
 
 # Mono compiles .aspx, Global.asax and .vbhtml by running vbnc: hand it to the SDK's Roslyn VB compiler.
 mkdir -p "$run/bin" "$run/nginx"
@@ -63,10 +63,8 @@ NGINX
 
 pids=()
 trap 'kill "${pids[@]}" 2>/dev/null || true; wait 2>/dev/null || true' EXIT INT TERM
-if [ -f stubs/SqlServer/bin/SqlServer.dll ]; then
-    dotnet stubs/SqlServer/bin/SqlServer.dll --schema src/App_Data --data "${SQLSERVER_DATA:-stubs/SqlServer/data}" &
-    pids+=($!)
-fi
+dotnet stubs/SqlServer/bin/SqlServer.dll --schema src/App_Data --data "${SQLSERVER_DATA:-stubs/SqlServer/data}" &
+pids+=($!)
 fastcgi-mono-server4 /applications=/:"$root/src" /socket=tcp:127.0.0.1:$fcgi_port &
 pids+=($!)
 nginx -c "$run/nginx/nginx.conf" &

@@ -52,6 +52,11 @@ Public Class Browser
         Return PostBack(f, changes)
     End Function
 
+    ''' <summary>Submits the current page's form (an MVC form) with its own fields and the given changes.</summary>
+    Public Function Submit(Optional changes As Dictionary(Of String, String) = Nothing) As String
+        Return PostBack(FormFields(), changes)
+    End Function
+
     Private Function PostBack(f As Dictionary(Of String, String), changes As Dictionary(Of String, String)) As String
         If changes IsNot Nothing Then
             For Each c In changes

@@ -1,0 +1,1 @@
+-- Web01, SQL Server catalog poem1_stock1: kdjdate.8 connects to it but sends it no SQL, so it holds no table the code uses
