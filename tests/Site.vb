@@ -105,19 +105,39 @@ Public Class Browser
         Return WebUtility.HtmlDecode(Regex.Replace(m.Groups(2).Value, "<[^>]*>", "")).Trim()
     End Function
 
-    ''' <summary>The cells of each row of the table with this id, as text.</summary>
-    Public Function Table(id As String) As List(Of String())
+    ''' <summary>The data rows of the GridView (or table) with this id, each as its cells' text: rows with as many cells as the header, header and pager left out.</summary>
+    Public Function Grid(id As String) As List(Of String())
         Dim rows As New List(Of String())
         Dim m = Regex.Match(Html, "<table[^>]*\bid=""" & Regex.Escape(id) & """[^>]*>(.*?)</table>", RegexOptions.Singleline)
         If Not m.Success Then Return rows
+        Dim header = Regex.Matches(m.Groups(1).Value, "<th\b", RegexOptions.Singleline).Count
         For Each tr As Match In Regex.Matches(m.Groups(1).Value, "<tr[^>]*>(.*?)</tr>", RegexOptions.Singleline)
-            Dim cells As New List(Of String)
-            For Each td As Match In Regex.Matches(tr.Groups(1).Value, "<t[dh][^>]*>(.*?)</t[dh]>", RegexOptions.Singleline)
-                cells.Add(WebUtility.HtmlDecode(Regex.Replace(td.Groups(1).Value, "<[^>]*>", "")).Trim())
-            Next
-            rows.Add(cells.ToArray())
+            Dim found = Cells(tr.Groups(1).Value, "td")
+            If found.Length > 0 AndAlso (header = 0 OrElse found.Length = header) Then rows.Add(found)
         Next
         Return rows
+    End Function
+
+    ''' <summary>The points (X, Y…) that the chart stand-in rendered for this series.</summary>
+    Public Function ChartPoints(series As String) As List(Of String())
+        Dim points As New List(Of String())
+        Dim m = Regex.Match(Html, "<caption>" & Regex.Escape(series) & "\b.*?</caption>(.*?)</table>", RegexOptions.Singleline)
+        If Not m.Success Then Return points
+        For Each tr As Match In Regex.Matches(m.Groups(1).Value, "<tr[^>]*>(.*?)</tr>", RegexOptions.Singleline)
+            points.Add(Cells(tr.Groups(1).Value, "td").Skip(1).ToArray())
+        Next
+        Return points
+    End Function
+
+    Private Shared Function Cells(row As String, tag As String) As String()
+        Return Regex.Matches(row, "<" & tag & "[^>]*>(.*?)</" & tag & ">", RegexOptions.Singleline).Cast(Of Match)().
+            Select(Function(c) WebUtility.HtmlDecode(Regex.Replace(c.Groups(1).Value, "<[^>]*>", "")).Trim()).ToArray()
+    End Function
+
+    ''' <summary>The href of the link with this id.</summary>
+    Public Function Link(id As String) As String
+        Dim m = Regex.Match(Html, "<a\b[^>]*\bid=""" & Regex.Escape(id) & """[^>]*>")
+        Return If(m.Success, Attr(m.Value, "href"), Nothing)
     End Function
 
     Public Shared Function Attr(tag As String, name As String) As String

@@ -1,0 +1,8 @@
+@ModelType IEnumerable(Of Web01.View_merage3)
+@Code
+    ViewData("Title") = "Index3"
+End Code
+
+<h2>Index3</h2>
+
+@Html.Partial("Index", Model)

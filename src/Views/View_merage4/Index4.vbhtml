@@ -1,0 +1,8 @@
+@ModelType IEnumerable(Of Web01.View_merage4)
+@Code
+    ViewData("Title") = "Index4"
+End Code
+
+<h2>Index4</h2>
+
+@Html.Partial("Index", Model)

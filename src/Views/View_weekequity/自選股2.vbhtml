@@ -1,0 +1,8 @@
+@ModelType IEnumerable(Of Web01.View_weekequity)
+@Code
+    ViewData("Title") = "自選股2"
+End Code
+
+<h2>自選股2</h2>
+
+@Html.Partial("Index", Model)

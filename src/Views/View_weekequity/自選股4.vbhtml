@@ -1,0 +1,8 @@
+@ModelType IEnumerable(Of Web01.View_weekequity)
+@Code
+    ViewData("Title") = "自選股4"
+End Code
+
+<h2>自選股4</h2>
+
+@Html.Partial("Index", Model)

@@ -1,0 +1,20 @@
+@ModelType Web01.View_主力加法人佔股本比彙總
+@Code
+    ViewData("Title") = "Delete"
+End Code
+
+<h2>Delete</h2>
+
+<h3>Are you sure you want to delete this?</h3>
+<div>
+    @Html.DisplayForModel()
+</div>
+
+@Using Html.BeginForm()
+    @Html.AntiForgeryToken()
+
+    @<div>
+        <input type="submit" value="Delete" /> |
+        @Html.ActionLink("Back to List", "Index")
+    </div>
+End Using

@@ -1,0 +1,8 @@
+@ModelType IEnumerable(Of Web01.incomesum)
+@Code
+    ViewData("Title") = "Index1"
+End Code
+
+<h2>Index1</h2>
+
+@Html.Partial("Index", Model)

@@ -1,0 +1,19 @@
+@ModelType Web01.綜合一天
+@Code
+    ViewData("Title") = "Edit"
+End Code
+
+<h2>Edit</h2>
+
+@Using Html.BeginForm()
+    @Html.AntiForgeryToken()
+    @Html.EditorForModel()
+
+    @<div>
+        <input type="submit" value="Save" />
+    </div>
+End Using
+
+<div>
+    @Html.ActionLink("Back to List", "Index")
+</div>

@@ -1,0 +1,8 @@
+@ModelType IEnumerable(Of Web01.綜合十天)
+@Code
+    ViewData("Title") = "自選股4"
+End Code
+
+<h2>自選股4</h2>
+
+@Html.Partial("Index", Model)
