@@ -6,7 +6,7 @@ root=$(cd "$(dirname "$0")" && pwd)
 cd "$root"
 port=${WEB01_PORT:-8080}
 fcgi_port=${WEB01_FASTCGI_PORT:-9000}
-run=${WEB01_RUN:-/tmp/web01-run}
+run=${WEB01_RUN:-/tmp/web01-run-$(echo "$root" | md5sum | cut -c1-8)}
 
 need=()
 for p in mono-complete mono-fastcgi-server4 nginx-light gss-ntlmssp libgdiplus; do

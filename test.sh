@@ -6,12 +6,13 @@ cd "$root"
 export SQLSERVER_DATA=$(mktemp -d)
 export NTLM_USER_FILE="$root/stubs/SqlServer/ntlm_user"
 export WEB01_URL="http://127.0.0.1:${WEB01_PORT:-8080}/"
-./start.sh > /tmp/web01-site.log 2>&1 &
+log=$(mktemp)
+./start.sh > "$log" 2>&1 &
 site=$!
 trap 'kill $site 2>/dev/null || true; wait $site 2>/dev/null || true; rm -rf "$SQLSERVER_DATA"' EXIT
 for i in $(seq 1 300); do
     curl -s -o /dev/null "${WEB01_URL}test.aspx" && break
-    kill -0 $site 2>/dev/null || { cat /tmp/web01-site.log; exit 1; }
+    kill -0 $site 2>/dev/null || { cat "$log"; exit 1; }
     sleep 1
 done
 dotnet test tests/Web01.Tests.vbproj -nologo "$@"
