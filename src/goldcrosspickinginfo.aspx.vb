@@ -29,7 +29,7 @@ Partial Public Class goldcrosspickinginfo
         ' set here first so that SelectedRow is the clicked row, not the previous one or Nothing.
         GridView2.SelectedIndex = e.NewSelectedIndex
 
-        Dim stockna = GridView2.SelectedRow.Cells(2).Text
+        Dim stockna = GridView2.SelectedRow.Cells(1).Text
         TextBox1.Text = stockna
         ' This index counts within the current page, not within the whole list.
         Session("selectnumber") = e.NewSelectedIndex
@@ -38,8 +38,8 @@ Partial Public Class goldcrosspickinginfo
         Dim stocknumber As String = ""
         ' The grid renders an empty cell as "&nbsp;", which Trim keeps, so that text would go into
         ' the links.
-        stocknumber = Trim(GridView2.SelectedRow.Cells(3).Text)
-        stockname = GridView2.SelectedRow.Cells(2).Text
+        stocknumber = Trim(GridView2.SelectedRow.Cells(2).Text)
+        stockname = GridView2.SelectedRow.Cells(1).Text
         Session("stockno") = Trim(GridView2.SelectedRow.Cells(2).Text)
         Session("stockname") = GridView2.SelectedRow.Cells(1).Text
         HyperLink41.Text = "點我看" & stockname & "理財寶線型"
@@ -529,8 +529,8 @@ WHERE          (日期 =
         Dim stocknumber As String = ""
         stocknumber = Trim(GridViewone.SelectedRow.Cells(2).Text)
         stockname = GridViewone.SelectedRow.Cells(1).Text
-        Session("stockno") = Trim(GridViewone.SelectedRow.Cells(3).Text)
-        Session("stockname") = GridViewone.SelectedRow.Cells(2).Text
+        Session("stockno") = Trim(GridViewone.SelectedRow.Cells(2).Text)
+        Session("stockname") = GridViewone.SelectedRow.Cells(1).Text
         HyperLink41.Text = "點我看" & stockname & "理財寶線型"
         HyperLink41.NavigateUrl = "https://www.cmoney.tw/finance/technicalanalysis.aspx?s=" & stocknumber
         HyperLink42.Text = "點我看" & stockname & "股狗網線型"
