@@ -529,8 +529,8 @@ WHERE          (日期 =
         Dim stocknumber As String = ""
         stocknumber = Trim(GridViewone.SelectedRow.Cells(2).Text)
         stockname = GridViewone.SelectedRow.Cells(1).Text
-        Session("stockno") = Trim(GridViewone.SelectedRow.Cells(2).Text)
-        Session("stockname") = GridViewone.SelectedRow.Cells(1).Text
+        Session("stockno") = Trim(GridViewone.SelectedRow.Cells(3).Text)
+        Session("stockname") = GridViewone.SelectedRow.Cells(2).Text
         HyperLink41.Text = "點我看" & stockname & "理財寶線型"
         HyperLink41.NavigateUrl = "https://www.cmoney.tw/finance/technicalanalysis.aspx?s=" & stocknumber
         HyperLink42.Text = "點我看" & stockname & "股狗網線型"
