@@ -105,10 +105,10 @@ Public Class Browser
         Return WebUtility.HtmlDecode(Regex.Replace(m.Groups(2).Value, "<[^>]*>", "")).Trim()
     End Function
 
-    ''' <summary>The data rows of the GridView (or table) with this id, each as its cells' text: rows with as many cells as the header, header and pager left out.</summary>
+    ''' <summary>The data rows of the GridView (or table) with this id (or the first with this class, e.g. an MVC list view's "table"), each as its cells' text: rows with as many cells as the header, header and pager left out.</summary>
     Public Function Grid(id As String) As List(Of String())
         Dim rows As New List(Of String())
-        Dim m = Regex.Match(Html, "<table[^>]*\bid=""" & Regex.Escape(id) & """[^>]*>(.*?)</table>", RegexOptions.Singleline)
+        Dim m = Regex.Match(Html, "<table[^>]*\b(?:id|class)=""" & Regex.Escape(id) & """[^>]*>(.*?)</table>", RegexOptions.Singleline)
         If Not m.Success Then Return rows
         Dim header = Regex.Matches(m.Groups(1).Value, "<th\b", RegexOptions.Singleline).Count
         For Each tr As Match In Regex.Matches(m.Groups(1).Value, "<tr[^>]*>(.*?)</tr>", RegexOptions.Singleline)

@@ -30,9 +30,9 @@ Public Class financesumsController
         ' name.
         If Session("名稱") = "" Then
 
-            ' Val turns the string into the number 202202, which is then compared against 日期.
+            ' Only the rows of 日期 202202.
             Return View(From cust In db.financesum
-                        Where cust.日期 = Val("202202")
+                        Where cust.日期 = 202202
                         Select cust)
 
         Else
@@ -78,25 +78,7 @@ Public Class financesumsController
             Return RedirectToAction("Index")
         End If
 
-        ' Invalid input falls through to the same session-filtered list that Index builds.
-        Dim selstr As String = Session("名稱")
-        Dim x As Integer = Session("月份")
-        Dim z As Integer = Session("季份")
-
-        If Session("名稱") = "" Then
-
-            Return View(From cust In db.financesum
-                        Where cust.日期 = Val("202202")
-                        Select cust)
-
-        Else
-
-            Return View(From cust In db.financesum
-                     Where cust.名稱 = selstr AndAlso cust.日期 <= z
-                     Order By cust.日期 Descending
-                     Select cust)
-
-        End If
+        Return View(financesum)
     End Function
 
     '<<<<<<<<<<<<<<< Edit(ByVal id As Integer?) 從資料視圖修改會員 >>>>>>>>>>>>>>
@@ -126,24 +108,7 @@ Public Class financesumsController
             Return RedirectToAction("Index")
         End If
 
-        Dim selstr As String = Session("名稱")
-        Dim x As Integer = Session("月份")
-        Dim z As Integer = Session("季份")
-
-        If Session("名稱") = "" Then
-
-            Return View(From cust In db.financesum
-                        Where cust.日期 = Val("202202")
-                        Select cust)
-
-        Else
-
-            Return View(From cust In db.financesum
-                     Where cust.名稱 = selstr AndAlso cust.日期 <= z
-                     Order By cust.日期 Descending
-                     Select cust)
-
-        End If
+        Return View(financesum)
     End Function
 
     '<<<<<<<<<<<<<<< Delete(ByVal id As Integer?) 從資料視圖刪除會員 >>>>>>>>>>>>>>

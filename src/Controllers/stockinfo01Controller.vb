@@ -103,7 +103,7 @@ Namespace Controllers
             If ModelState.IsValid Then
                 db.stockinfo01.Add(stockinfo01)
                 db.SaveChanges()
-                Return RedirectToAction("Index")
+                Return RedirectToAction("info01")
             End If
 
             Return View(stockinfo01)
@@ -134,7 +134,7 @@ Namespace Controllers
                 ' Bind is saved as its default.
                 db.Entry(stockinfo01).State = EntityState.Modified
                 db.SaveChanges()
-                Return RedirectToAction("Index")
+                Return RedirectToAction("info01")
             End If
 
             Return View(stockinfo01)
@@ -164,7 +164,7 @@ Namespace Controllers
             Dim stockinfo01 As stockinfo01 = db.stockinfo01.Find(id)
             db.stockinfo01.Remove(stockinfo01)
             db.SaveChanges()
-            Return RedirectToAction("Index")
+            Return RedirectToAction("info01")
         End Function
 
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
