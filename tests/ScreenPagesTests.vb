@@ -2,7 +2,7 @@ Imports Xunit
 
 ''' <summary>
 ''' Seeds and checks shared by the pages below: the stock list of GoldenCross1InfoTests (台積電, 聯電, 鴻海, 台塑)
-''' with industries, and the screening tables (win, winnew, View_stockchange, View_basicinfo, View_value) for them.
+''' with industries, and the screening tables (win, winnew, View_stockchange, View_basicinfo, View_value; the views Button139 joins left empty).
 ''' </summary>
 Friend Module Screens
     ' name, code, industry, capital, win: macd, 日kd, 週kd, 月kd, 均價, 均量, 三大法人, 投信, 外資, 集中度1日, 集中度5..60日
@@ -14,7 +14,8 @@ Friend Module Screens
 
     Public Sub Seed()
         GoldenCross1InfoTests.SeedStockList()
-        Db.Exec("stockchangedate", "DELETE FROM win; DELETE FROM winnew; DELETE FROM View_stockchange; DELETE FROM View_basicinfo; DELETE FROM View_value")
+        Db.Exec("stockchangedate", "DELETE FROM win; DELETE FROM winnew; DELETE FROM View_stockchange; DELETE FROM View_basicinfo; DELETE FROM View_value; " &
+                "DELETE FROM View_chips5table; DELETE FROM avggold融資券; DELETE FROM View_weekequity; DELETE FROM linedaysort; DELETE FROM day1macd; DELETE FROM day1kd; DELETE FROM 主力加法人佔股本比彙總; DELETE FROM todaydi; DELETE FROM trend")
         For Each s In Stocks
             Db.Exec("stockchangedate", "UPDATE avggold SET 產業分類 = @p1, 交易所分類 = N'上市', 股本億 = @p2 WHERE 股票代號 = @p0", s(1), s(2), s(3))
             Db.Exec("stockchangedate", "INSERT INTO win (股票名稱, 股票代號, macd, 日kd黃金交叉, 週kd黃金交叉, 月kd黃金交叉, 均價黃金交叉次數, 均量黃金交叉次數, 三大法人黃金交叉次數, 投信黃金交叉次數, 外資黃金交叉次數, 集中度1日, 集中度5日, 集中度10日, 集中度20日, 集中度60日, 站上均價數, 產業分類, 交易所分類, 股本億) " &
