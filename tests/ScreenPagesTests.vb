@@ -170,7 +170,7 @@ Public Class FinancingBillsCountTests
         b.Get(Page)
         Dim inputs As New Dictionary(Of String, String) From {{"TextBox1", "電"}, {"kind", "半導"}, {"daymacd", "0"}, {"daykd", "0"}, {"weekkd", "0"}, {"monthkd", "0"},
             {"crossprice", "3"}, {"crossamount", "0"}, {"three", "0"}, {"three投", "0"}, {"three外", "0"}, {"chips1", "4"}, {"chips60", "5"}}
-        ' Button138 and Button142 put 自動編號 first (given SQL): the name is in cell 2, and selecting a row puts it into the links.
+        ' Button138 and Button142 put 自動編號 first (given SQL): the name is in cell 2; selecting a row puts the number into TextBox1 and the name into the links.
         Screens.Run(b, inputs, New Dictionary(Of String, String()) From {
             {"Button145", {"台積電", "聯電"}}, {"Button139", {"台積電", "聯電"}}, {"Button140", {"台積電", "聯電"}}, {"Button141", {"台積電", "聯電"}},
             {"Button146", {"台積電", "聯電"}}, {"Button143", {"鴻海", "聯電", "台積電"}}, {"Button150", {"聯電", "台積電"}}, {"Button151", {"台積電", "聯電"}},
@@ -184,6 +184,7 @@ Public Class FinancingBillsCountTests
         Next
         b.PostEvent("GridViewone", "Select$0")
         Assert.Equal("https://www.wantgoo.com/stock/鴻海", b.Link("HyperLink44"))
+        Assert.Equal(CStr(Db.Query("stockchangedate", "SELECT 自動編號 FROM View_avg資使用率count WHERE 代號 = N'2317'").Rows(0)(0)), b.Field("TextBox1"))
     End Sub
 
     <Fact>
