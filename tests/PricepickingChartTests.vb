@@ -194,4 +194,58 @@ Public Class PricepickingChartTests
             Assert.Equal({"100", "0", "50", "0", "50"}, {b.Field("總量"), b.Field("daymacd"), b.Field("daykd"), b.Field("weekkd"), b.Field("monthkd")})
         Next
     End Sub
+    <Fact>
+    Public Sub WatchListsTakeGridRowsAndJoinWinnew()
+        SeedOpening()
+        Seed("stockchangedate", "trend", "名稱, 代號, 一日漲幅", {"台積電", "2330", 1.0}, {"聯電", "2303", 5.0}, {"台塑", "1301", 3.0})
+        Seed("stockchangedate", "winnew", "股票代號, 股票名稱, 均價黃金交叉次數", {2330, "台積電", 2}, {1301, "台塑", 5}, {2303, "聯電", 9})
+        For Each p In Pages
+            Db.Exec("stockchangedate", "DELETE FROM incomechar3; DELETE FROM incomechar5")
+            Dim b As New Browser()
+            b.Get(p)
+            b.Click("Button126", New Dictionary(Of String, String) From {{"topno1", "1"}, {"DropDownList2", "3"}})
+            Dim saved = Db.Query("stockchangedate", "SELECT 名稱, 代號 FROM incomechar3 ORDER BY 識別碼")
+            Assert.Equal({"聯電|2303", "台塑|1301"}, saved.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "|" & r(1)).ToArray())
+            b.Click("Button138", New Dictionary(Of String, String) From {{"TextBox1", "台"}})
+            b.Click("Button144", New Dictionary(Of String, String) From {{"DropDownList2", "5"}})
+            saved = Db.Query("stockchangedate", "SELECT 名稱, 代號 FROM incomechar5 ORDER BY 識別碼")
+            Assert.Equal({"台積電|2330", "台塑|1301"}, saved.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "|" & r(1)).ToArray())
+            b.Click("myselfselect", New Dictionary(Of String, String) From {{"DropDownList3", "incomechar3"}})
+            Assert.Equal({"聯電", "台塑"}, Column(b, "GridViewone", 1))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub PageSizeButtonsSetGridView2Paging()
+        SeedOpening()
+        For i = 1 To 9
+            Db.Exec("stockchangedate", "INSERT INTO trend (名稱, 代號, 一日漲幅) VALUES (@p0, @p1, 0)", "股" & i, CStr(9000 + i))
+        Next
+        For Each p In Pages
+            Dim b As New Browser()
+            b.Get(p)
+            b.Click("Button93", New Dictionary(Of String, String) From {{"TextBox11", "3"}})
+            Assert.Equal({"聯電", "鴻海", "台積電"}, Column(b, "GridView2", 1))
+            b.Click("Button87")
+            Assert.Equal(10, b.Grid("GridView2").Count)
+            b.Click("Button88")
+            Assert.Equal(12, b.Grid("GridView2").Count)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub BatchChartButtonEndsOnTheLastOfTheTopRows()
+        SeedOpening()
+        SeedCharts()
+        For Each p In Pages
+            Dim b As New Browser()
+            b.Get(p)
+            b.Click("Button138", New Dictionary(Of String, String) From {{"TextBox1", ""}})
+            Assert.Equal({"台積電", "聯電", "鴻海"}, Column(b, "GridViewone", 1))
+            b.Click("Button160", New Dictionary(Of String, String) From {{"topno1", "2"}})
+            Assert.StartsWith("巳完成", b.Html)
+            Assert.Equal({"1|7", "2|8"}, Points(b, "Series1"))
+            Assert.Equal("聯電(成交價 標準差1.5倍)", Title(b))
+        Next
+    End Sub
 End Class
