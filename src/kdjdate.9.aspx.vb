@@ -275,7 +275,7 @@ Partial Public Class kdjdate
     ''' Sets the sort order and the two threshold boxes to each screen's defaults. Screens with no
     ''' case here leave the current values unchanged.
     ''' </summary>
-    Private Sub DropDownList2_TextChanged(sender As Object, e As EventArgs) Handles DropDownList2.TextChanged
+    Private Sub DropDownList2_TextChanged(sender As Object, e As EventArgs) Handles DropDownList2.SelectedIndexChanged
         Select Case DropDownList2.Text
             Case "十日融資減少張數"
                 ' Ascending puts the smallest 十日融資張數 first. The other screens sort descending, so
