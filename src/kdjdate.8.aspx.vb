@@ -26,7 +26,7 @@ Partial Public Class kdjdate
                 protal = "Data Source=db01.example;Initial Catalog=poem1_stock11;Integrated Security=True"
             Case "土洋同買投信"
                 protal = "Data Source=db01.example;Initial Catalog=stockchangedate;Integrated Security=True"
-            Case "土洋同買外資"
+            Case "土洋同買外資", "投信連買", "外資連買"
                 protal = "Data Source=db01.example;Initial Catalog=stockchangedate;Integrated Security=True"
             Case "成交金額"
                 protal = "Data Source=db01.example;Initial Catalog=poem1_stock7;Integrated Security=True"

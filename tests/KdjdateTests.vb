@@ -48,7 +48,7 @@ Public Class KdjdateTests
             {"台積電", "2330", 30, 5, 20220301}, {"聯電", "2303", 50, 1, 20220301}, {"台塑", "1301", 90, -1, 20220301}, {"鴻海", "2317", 10, 2, 20220301},
             {"台積電", "2330", 20, 1, 20220302}, {"聯電", "2303", 40, 1, 20220302}, {"鴻海", "2317", 70, 3, 20220303}, {"台積電", "2330", 60, 1, 20220303}, {"台塑", "1301", 5, -2, 20220303})
         PricepickingChartTests.Seed("stockchangefour", "chips4", "識別碼, 股票名稱, 集中度5日, 集中度1日, 日期, 總量", {11, "台積電", 5, 3, 20220303, 500}, {12, "聯電", 2, 7, 20220303, 300}, {13, "台塑", 9, 9, 20220303, 50}, {14, "鴻海", 1, 8, 20220302, 500})
-        Db.Exec("poem1_stock11", "DELETE FROM poema150_Investment; DELETE FROM poema150_test")
+        Db.Exec("poem1_stock11", "DELETE FROM poema150_Investment; DELETE FROM poema150_onlyInvestment; DELETE FROM poema150_test")
         Dim b = Opened()
         b.PostEvent("DropDownList2", "", Pick("土洋同買投信"))
         b.Click("Button19", New Dictionary(Of String, String) From {{"起", "20220301"}, {"迄", "20220302"}, {"topvalue", "2"}})
@@ -59,6 +59,8 @@ Public Class KdjdateTests
                      Rows("poem1_stock11", "SELECT name1, mail1, word1, 時間戳記 FROM poema150_Investment ORDER BY 識別碼"))
         b.Click("Button21", New Dictionary(Of String, String) From {{"DropDownList2", "四季紅"}, {"keyword3", "100"}})
         Assert.Equal({"12|聯電|2|7|20220303", "11|台積電|5|3|20220303"}, Rows("poem1_stock11", "SELECT 識別碼, 股票名稱, 集中度五日, 集中度一日, 日期 FROM poema150_test"))
+        b.Click("Button21", Pick("投信連買"))
+        Assert.Equal({"鴻海2317|70|3|20220303", "台積電2330|60|1|20220303", "台塑1301|5|-2|20220303"}, Rows("poem1_stock11", "SELECT name1, mail1, word1, 時間戳記 FROM poema150_onlyInvestment ORDER BY 識別碼"))
     End Sub
 
     <Fact>
