@@ -13,7 +13,7 @@ Public Class KdjdateTests
     End Function
 
     Private Shared Function Opened() As Browser
-        PricepickingChartTests.Seed("stockchangedate", "View_poem1_stock", "識別碼, 時間戳記", {1, 20220305}, {2, 20220301}, {3, 20220302})
+        Db.Seed("stockchangedate", "View_poem1_stock", "識別碼, 時間戳記", {1, 20220305}, {2, 20220301}, {3, 20220302})
         Dim b As New Browser()
         b.Get(Page)
         Return b
@@ -44,10 +44,10 @@ Public Class KdjdateTests
 
     <Fact>
     Public Sub Button19AndButton21CopyTheScreenIntoTheTrackingTables()
-        PricepickingChartTests.Seed("stockchangedate", "threemastervalue", "名稱, 代號, 投信, 外資, 日期",
+        Db.Seed("stockchangedate", "threemastervalue", "名稱, 代號, 投信, 外資, 日期",
             {"台積電", "2330", 30, 5, 20220301}, {"聯電", "2303", 50, 1, 20220301}, {"台塑", "1301", 90, -1, 20220301}, {"鴻海", "2317", 10, 2, 20220301},
             {"台積電", "2330", 20, 1, 20220302}, {"聯電", "2303", 40, 1, 20220302}, {"鴻海", "2317", 70, 3, 20220303}, {"台積電", "2330", 60, 1, 20220303}, {"台塑", "1301", 5, -2, 20220303})
-        PricepickingChartTests.Seed("stockchangefour", "chips4", "識別碼, 股票名稱, 集中度5日, 集中度1日, 日期, 總量", {11, "台積電", 5, 3, 20220303, 500}, {12, "聯電", 2, 7, 20220303, 300}, {13, "台塑", 9, 9, 20220303, 50}, {14, "鴻海", 1, 8, 20220302, 500})
+        Db.Seed("stockchangefour", "chips4", "識別碼, 股票名稱, 集中度5日, 集中度1日, 日期, 總量", {11, "台積電", 5, 3, 20220303, 500}, {12, "聯電", 2, 7, 20220303, 300}, {13, "台塑", 9, 9, 20220303, 50}, {14, "鴻海", 1, 8, 20220302, 500})
         Db.Exec("poem1_stock11", "DELETE FROM poema150_Investment; DELETE FROM poema150_onlyInvestment; DELETE FROM poema150_test")
         Dim b = Opened()
         b.PostEvent("DropDownList2", "", Pick("土洋同買投信"))
@@ -65,7 +65,7 @@ Public Class KdjdateTests
 
     <Fact>
     Public Sub TrackingTableIsShownTrimmedUpToADateAndEmptied()
-        PricepickingChartTests.Seed("poem1_stock11", "poema150_Investment", "name1, mail1, word1, 時間戳記", {"聯電2303", 50, 1, 20220303}, {"台積電2330", 30, 5, 20220301}, {"鴻海2317", 70, 3, 20220302})
+        Db.Seed("poem1_stock11", "poema150_Investment", "name1, mail1, word1, 時間戳記", {"聯電2303", 50, 1, 20220303}, {"台積電2330", 30, 5, 20220301}, {"鴻海2317", 70, 3, 20220302})
         Dim b = Opened()
         b.Click("計算31", Pick("土洋同買投信"))
         Assert.Equal({"聯電2303", "台積電2330", "鴻海2317"}, PricepickingChartTests.Column(b, "GridView2", 1))
@@ -79,7 +79,7 @@ Public Class KdjdateTests
     <Fact>
     Public Sub Button18PivotsTheLast23DaysAndButton103SavesTheTopRows()
         Dim t = Function(offset As Integer) CInt(Day(offset))
-        PricepickingChartTests.Seed("stockchangedate", "poema150_5", "name1, word1, 時間戳記",
+        Db.Seed("stockchangedate", "poema150_5", "name1, word1, 時間戳記",
             {"台積電2330", 5, t(0)}, {"台積電2330", 3, t(-1)}, {"聯電2303", 9, t(0)}, {"台塑1301", 1, t(0)}, {"台塑1301", 4, t(-22)}, {"鴻海2317", 7, t(-30)})
         Db.Exec("stockchangedate", "DELETE FROM incomechar4")
         Dim b = Opened()
@@ -96,7 +96,7 @@ Public Class KdjdateTests
     <Fact>
     Public Sub GoldenCrossNewEntriesAndDropOuts()
         Dim t = Function(offset As Integer) CInt(Day(offset))
-        PricepickingChartTests.Seed("stockchangedate", "winnewdate", "股票名稱, 股票代號, 均價黃金交叉次數, 日期",
+        Db.Seed("stockchangedate", "winnewdate", "股票名稱, 股票代號, 均價黃金交叉次數, 日期",
             {"台積電", 2330, 3, t(0)}, {"台積電", 2330, 1, t(-5)}, {"聯電", 2303, 2, t(0)}, {"聯電", 2303, 1, t(-30)}, {"台塑", 1301, 1, t(-2)},
             {"鴻海", 2317, 1, t(0)}, {"鴻海", 2317, 1, t(-2)}, {"長榮", 2603, 5, t(0)}, {"華碩", 2357, 0, t(-2)})
         Dim b = Opened()

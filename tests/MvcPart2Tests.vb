@@ -16,14 +16,6 @@ Friend Module MvcPart2
     End Function
 
     ''' <summary>Empties the table and inserts one row per values array into the columns named.</summary>
-    Public Sub Seed(table As String, columns As String, ParamArray rows As IEnumerable())
-        Db.Exec(Catalog, "DELETE FROM [" & table & "]")
-        Dim values = String.Join(", ", columns.Split(","c).Select(Function(c, i) "@p" & i))
-        For Each r In rows
-            Db.Exec(Catalog, "INSERT INTO [" & table & "] (" & columns & ") VALUES (" & values & ")", r.Cast(Of Object)().ToArray())
-        Next
-    End Sub
-
     ''' <summary>The cells under this header in the list that url shows.</summary>
     Public Function Column(b As Browser, url As String, header As String) As String()
         b.Get(url)
@@ -60,16 +52,16 @@ Public Class MerageTests
     ''' <summary>Each list keeps the stocks of its own watch list and ranks them by its first key, then its second; merage1/2 match a text 代號 ("0050") to the list's integer 代號 (50).</summary>
     <Fact>
     Public Sub ListsKeepTheirWatchListAndRank()
-        Seed("incomechar", "代號", {2330}, {50}, {1301})
+        Db.Seed(Catalog, "incomechar", "代號", {2330}, {50}, {1301})
         Dim codes = {2317, 2330, 50, 1301}
         For n = 1 To 4
-            Seed("incomechar" & n, "代號", {codes(n - 1)})
+            Db.Seed(Catalog, "incomechar" & n, "代號", {codes(n - 1)})
         Next
         Dim merages = {({"View_merage1", "名稱", "代號", "均價黃金交叉次數", "[股權近二期增幅%]"}), ({"View_merage2", "名稱", "代號", "合計一天", "均價黃金交叉次數"}),
                        ({"View_merage3", "股票名稱", "股票代號", "均價黃金交叉次數", "集中度1日"}), ({"View_merage4", "股票名稱", "股票代號", "正負DI百分比", "均價黃金交叉次數"})}
         Dim b As New Browser()
         For Each m In merages
-            Seed(m(0), String.Join(", ", m.Skip(1)), {"台積電", "2330", 5.0, 1.0}, {"元大台灣50", "0050", 5.0, 3.0}, {"台塑", "1301", 9.0, 0.0}, {"鴻海", "2317", 7.0, 0.0})
+            Db.Seed(Catalog, m(0), String.Join(", ", m.Skip(1)), {"台積電", "2330", 5.0, 1.0}, {"元大台灣50", "0050", 5.0, 3.0}, {"台塑", "1301", 9.0, 0.0}, {"鴻海", "2317", 7.0, 0.0})
             Assert.Equal({"台塑", "元大台灣50", "台積電"}, Column(b, m(0) & "/Index", m(1)))
             Dim expected = {"鴻海", "台積電", "元大台灣50", "台塑"}
             For n = 1 To 4
@@ -90,7 +82,7 @@ End Class
 ''' <summary>View_weekequity: weekly holder ratios for the session's stock, all stocks, or a watch list.</summary>
 Public Class WeekequityTests
     Private Shared Sub SeedWeeks()
-        Seed("View_weekequity", "名稱, 代號, 一週庫存比率, 近二期增幅",
+        Db.Seed(Catalog, "View_weekequity", "名稱, 代號, 一週庫存比率, 近二期增幅",
              {"台積電", 2330, 1.0, 2.0}, {"聯電", 2303, 9.0, 8.0}, {"台積電", 2330, 3.0, 1.0}, New Object() {Nothing, Nothing, 0.0, 5.0},
              {"台塑", 1301, 4.0, 6.0}, {"鴻海", 2317, 0.0, 7.0}, {"聯發科", 2454, 0.0, 4.0}, {"中華電", 2412, 0.0, 3.0})
     End Sub
@@ -112,10 +104,10 @@ Public Class WeekequityTests
     <Fact>
     Public Sub WatchListsJoinTheirTables()
         SeedWeeks()
-        Seed("incomechar", "代號", {2330}, {1301})
+        Db.Seed(Catalog, "incomechar", "代號", {2330}, {1301})
         Dim codes = {2303, 2317, 2454, 2412, 1301}
         For n = 1 To 5
-            Seed("incomechar" & n, "代號", {codes(n - 1)})
+            Db.Seed(Catalog, "incomechar" & n, "代號", {codes(n - 1)})
         Next
         Dim b As New Browser()
         Assert.Equal({"台塑", "台積電", "台積電"}, Column(b, "View_weekequity/自選股0", "名稱"))
@@ -137,10 +129,10 @@ Public Class 綜合Tests
     ''' 自選股0–5 the stocks of incomechar, incomechar1…5 ranked by 主力加法人比率合計.</summary>
     <Fact>
     Public Sub OneDayListsByNameFirstFiftyAndWatchLists()
-        Seed("綜合一天", "名稱, 代號, 主力加法人比率合計", Enumerable.Range(1, 51).Select(Function(i) New Object() {If(i = 2 OrElse i = 51, "台積電", "股" & i), i, CDbl(i)}).ToArray())
-        Seed("incomechar", "代號", {3}, {5}, {4})
+        Db.Seed(Catalog, "綜合一天", "名稱, 代號, 主力加法人比率合計", Enumerable.Range(1, 51).Select(Function(i) New Object() {If(i = 2 OrElse i = 51, "台積電", "股" & i), i, CDbl(i)}).ToArray())
+        Db.Seed(Catalog, "incomechar", "代號", {3}, {5}, {4})
         For n = 1 To 5
-            Seed("incomechar" & n, "代號", {10 + n})
+            Db.Seed(Catalog, "incomechar" & n, "代號", {10 + n})
         Next
         Dim b = WithStock("台積電")
         Assert.Equal({"2", "51"}, Column(b, "綜合一天/Index", "代號"))
@@ -156,10 +148,10 @@ Public Class 綜合Tests
     ''' nothing without one; each 自選股 action ranks the stocks of incomechar by 主力加法人比率合計.</summary>
     <Fact>
     Public Sub LongerPeriodsListByNameAllAndWatchList()
-        Seed("incomechar", "代號", {2330}, {1301})
+        Db.Seed(Catalog, "incomechar", "代號", {2330}, {1301})
         Dim b = WithStock("台積電")
         For Each p In {({"綜合三天", "自選股2"}), ({"綜合五天", "自選股3"}), ({"綜合十天", "自選股4"}), ({"綜合二十天", "自選股5"})}
-            Seed(p(0), "名稱, 代號, 主力加法人比率合計", {"聯電", 2303, 1.0}, {"台積電", 2330, 2.0}, {"台塑", 1301, 3.0}, {"台積電", 2330, 4.0})
+            Db.Seed(Catalog, p(0), "名稱, 代號, 主力加法人比率合計", {"聯電", 2303, 1.0}, {"台積電", 2330, 2.0}, {"台塑", 1301, 3.0}, {"台積電", 2330, 4.0})
             Assert.Equal({"2", "4"}, Column(b, p(0) & "/Index", "主力加法人比率合計"))
             Assert.Equal({"台積電", "台塑", "台積電"}, Column(b, p(0) & "/" & p(1), "名稱"))
             If p(0) = "綜合三天" Then Continue For
@@ -181,8 +173,8 @@ End Class
 Public Class 彙總Tests
     <Fact>
     Public Sub IndexesShowTheSessionStock()
-        Seed("View_均線均量彙總", "股票名稱, 股票代號, 五日乖離", {"聯電", "2303", 2.0}, {"台積電", "2330", 1.5})
-        Seed("View_主力加法人佔股本比彙總", "名稱, 代號, 合計一天", {"台積電", "2330", 1.0}, {"聯電", "2303", 9.0}, {"台積電", "2330", 3.0})
+        Db.Seed(Catalog, "View_均線均量彙總", "股票名稱, 股票代號, 五日乖離", {"聯電", "2303", 2.0}, {"台積電", "2330", 1.5})
+        Db.Seed(Catalog, "View_主力加法人佔股本比彙總", "名稱, 代號, 合計一天", {"台積電", "2330", 1.0}, {"聯電", "2303", 9.0}, {"台積電", "2330", 3.0})
         Dim b = WithStock("台積電")
         Assert.Equal({"1.5"}, Column(b, "View_均線均量彙總/Index", "五日乖離"))
         Assert.Equal({"3", "1"}, Column(b, "View_主力加法人佔股本比彙總/Index", "合計一天"))
@@ -200,7 +192,7 @@ Public Class RankingTests
     <Fact>
     Public Sub ListsShowTheirRows()
         For Each l In {({"View_成交值前150名_黃金交叉等", "名稱"}), ({"View_外資排名一天_黃金交叉", "名稱"}), ({"View_投信排名一天_黃金交叉", "名稱"}), ({"View_外資排名一天不含ky", "name1"})}
-            Seed(l(0), l(1), {"台積電"}, {"聯電"}, {"鴻海"})
+            Db.Seed(Catalog, l(0), l(1), {"台積電"}, {"聯電"}, {"鴻海"})
             Assert.Equal({"台積電", "聯電", "鴻海"}, Column(New Browser(), l(0) & "/Index", l(1)))
         Next
     End Sub
@@ -209,7 +201,7 @@ Public Class RankingTests
     <Fact>
     Public Sub MarketsShowTheNewestThirty()
         For Each t In {"View_櫃買市場1", "View_集中市場1"}
-            Seed(t, "股票名稱, 日期", Enumerable.Range(1, 31).Select(Function(i) New Object() {"股" & i, New Date(2022, 1, 1).AddDays(i)}).ToArray())
+            Db.Seed(Catalog, t, "股票名稱, 日期", Enumerable.Range(1, 31).Select(Function(i) New Object() {"股" & i, New Date(2022, 1, 1).AddDays(i)}).ToArray())
             Assert.Equal(Enumerable.Range(2, 30).Reverse().Select(Function(i) "股" & i).ToArray(), Column(New Browser(), t & "/Index", "股票名稱"))
         Next
     End Sub

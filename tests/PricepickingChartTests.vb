@@ -6,14 +6,6 @@ Public Class PricepickingChartTests
     Private Shared ReadOnly Pages As String() = {"pricepicking2.aspx", "pricepicking4.aspx"}
 
     ''' <summary>Empties the table, then inserts each row's values into the given columns.</summary>
-    Public Shared Sub Seed(catalog As String, table As String, columns As String, ParamArray rows As IEnumerable())
-        Db.Exec(catalog, "DELETE FROM " & table)
-        Dim names = String.Join(", ", columns.Split(","c).Select(Function(c, i) "@p" & i))
-        For Each r In rows
-            Db.Exec(catalog, "INSERT INTO " & table & " (" & columns & ") VALUES (" & names & ")", r.Cast(Of Object)().ToArray())
-        Next
-    End Sub
-
     Public Shared Function Column(b As Browser, grid As String, index As Integer) As String()
         Return b.Grid(grid).Select(Function(r) r(index)).ToArray()
     End Function
@@ -35,21 +27,21 @@ Public Class PricepickingChartTests
     ''' <summary>Month, season, a start date of 20220301 and a GridView2 of 聯電, 鴻海, 台積電 (by one-day rise).</summary>
     Public Shared Sub SeedOpening()
         GoldenCross1InfoTests.SeedStockList()
-        Seed("stockchangedate", "View_poem1_stock", "識別碼, 時間戳記", {1, 20220305}, {2, 20220301}, {3, 20220302})
-        Seed("stockchangedate", "trend", "名稱, 代號, 一日漲幅", {"台積電", "2330", 1.0}, {"聯電", "2303", 5.0}, {"鴻海", "2317", 3.0})
+        Db.Seed("stockchangedate", "View_poem1_stock", "識別碼, 時間戳記", {1, 20220305}, {2, 20220301}, {3, 20220302})
+        Db.Seed("stockchangedate", "trend", "名稱, 代號, 一日漲幅", {"台積電", "2330", 1.0}, {"聯電", "2303", 5.0}, {"鴻海", "2317", 3.0})
     End Sub
 
     ''' <summary>Price and volume bands, OBV, OBV net and J/MACD rows: 台積電 k = 1, 2, 3 on 0228, 0301, 0302; 聯電 k = 7, 8 on 0301, 0302.</summary>
     Private Shared Sub SeedCharts()
         Dim rows = {({"台積電", "2330", 20220228, 1}), ({"台積電", "2330", 20220301, 2}), ({"聯電", "2303", 20220301, 7}), ({"台積電", "2330", 20220302, 3}), ({"聯電", "2303", 20220302, 8})}
         Dim band = rows.Select(Function(r) New Object() {r(0), r(1), r(2), r(3) + 1, r(3) + 2, r(3) - 1, 10 * r(3) + 1, 10 * r(3) + 2, 10 * r(3) - 1}).ToArray()
-        Seed("stockchangedate", "標準差資訊2", "名稱, 代號, 日期, 五十日均價, 均價上限, 均價下限, 五十日均量, 均量上限, 均量下限", band)
-        Seed("stockchangedate", "basicinfo", "代號, 日期, 成交價, 總量", rows.Select(Function(r) New Object() {r(1), r(2), r(3), 10 * r(3)}).ToArray())
-        Seed("stockchangedate", "obvdate", "名稱, 代號, 日期, 今天成交價, obv成交量", rows.Select(Function(r) New Object() {r(0), r(1), r(2), r(3), 100 * r(3)}).ToArray())
-        Seed("stockchangedate", "obvday34avg", "代號, 日期, day34avg", {"2330", 20220302, 55.0})
-        Seed("stockchangedate", "obvdatea", "名稱, 代號, 日期, 今天成交價, obv成交量", rows.Select(Function(r) New Object() {r(0), r(1), r(2), r(3), -100 * r(3)}).ToArray())
-        Seed("stockchangedate", "RSVdate", "名稱, 代號, 日期, 成交價, 總量, 當日J值", rows.Select(Function(r) New Object() {r(0), r(1), r(2), r(3), 10 * r(3), 30 * r(3)}).ToArray())
-        Seed("stockchangedate", "macdchartable", "股票代號, 日期, macd", rows.Select(Function(r) New Object() {r(1), r(2), r(3) / 10}).ToArray())
+        Db.Seed("stockchangedate", "標準差資訊2", "名稱, 代號, 日期, 五十日均價, 均價上限, 均價下限, 五十日均量, 均量上限, 均量下限", band)
+        Db.Seed("stockchangedate", "basicinfo", "代號, 日期, 成交價, 總量", rows.Select(Function(r) New Object() {r(1), r(2), r(3), 10 * r(3)}).ToArray())
+        Db.Seed("stockchangedate", "obvdate", "名稱, 代號, 日期, 今天成交價, obv成交量", rows.Select(Function(r) New Object() {r(0), r(1), r(2), r(3), 100 * r(3)}).ToArray())
+        Db.Seed("stockchangedate", "obvday34avg", "代號, 日期, day34avg", {"2330", 20220302, 55.0})
+        Db.Seed("stockchangedate", "obvdatea", "名稱, 代號, 日期, 今天成交價, obv成交量", rows.Select(Function(r) New Object() {r(0), r(1), r(2), r(3), -100 * r(3)}).ToArray())
+        Db.Seed("stockchangedate", "RSVdate", "名稱, 代號, 日期, 成交價, 總量, 當日J值", rows.Select(Function(r) New Object() {r(0), r(1), r(2), r(3), 10 * r(3), 30 * r(3)}).ToArray())
+        Db.Seed("stockchangedate", "macdchartable", "股票代號, 日期, macd", rows.Select(Function(r) New Object() {r(1), r(2), r(3) / 10}).ToArray())
     End Sub
 
     <Fact>
@@ -67,7 +59,7 @@ Public Class PricepickingChartTests
     Public Sub Button3AndRowSelectionKeepTheStockAndRedrawTheLastChart()
         SeedOpening()
         SeedCharts()
-        Seed("stockchangedate", "trend", "名稱, 代號, 一日漲幅", {"台積電", "2330", 1.0}, {"聯電", "2303", 5.0}, {"台塑", "1301", 3.0})
+        Db.Seed("stockchangedate", "trend", "名稱, 代號, 一日漲幅", {"台積電", "2330", 1.0}, {"聯電", "2303", 5.0}, {"台塑", "1301", 3.0})
         For Each p In Pages
             Dim b As New Browser()
             b.Get(p)
@@ -133,33 +125,33 @@ Public Class PricepickingChartTests
     ''' <summary>台積電 2330, 台塑 1301 (volume 50) and 聯電 2303 in every table the screens join, with counts that order them differently per screen.</summary>
     Public Shared Sub SeedScreens()
         Const C = "stockchangedate"
-        Seed(C, "avggold", "股票代號, 股票名稱, 日期, 均價黃金交叉次數, 均量黃金交叉次數, 產業分類, 交易所分類, 股本億", {"2330", "台積電", 20220302, 2, 4, "半導體", "上市", 100}, {"1301", "台塑", 20220302, 5, 1, "塑膠", "上市", 50}, {"2303", "聯電", 20220302, 9, 2, "半導體", "上市", 80})
-        Seed(C, "winnew", "股票代號, 股票名稱, 均價黃金交叉次數, 均量黃金交叉次數, 站均, macd, 產業分類, 交易所分類", {2330, "台積電", 2, 4, 8, 1, "半導體", "上市"}, {1301, "台塑", 5, 1, 5, 1, "塑膠", "上市"}, {2303, "聯電", 9, 2, 1, 1, "半導體", "上市"})
-        Seed(C, "View_basicinfo", "代號, 名稱, 總量", {"2330", "台積電", 500}, {"1301", "台塑", 50}, {"2303", "聯電", 300})
-        Seed(C, "View_stockchange", "代號, 名稱, 總量", {"2330", "台積電", 500}, {"1301", "台塑", 50}, {"2303", "聯電", 300})
-        Seed(C, "View_value", "代號", {"2330"}, {"1301"}, {"2303"})
-        Seed(C, "day1macd", "股票代號, macd", {"2330", 1}, {"1301", 1}, {"2303", 1})
-        Seed(C, "day1kd", "股票代號, k9, 週k9, 月k9", {"2330", 10, 10, 10}, {"1301", 10, 10, 10}, {"2303", 20, 20, 20})
-        Seed(C, "linedaysort", "代號, 站均", {"2330", 8}, {"1301", 5}, {"2303", 1})
-        Seed(C, "avggold三大法人", "股票代號, 三大法人黃金交叉次數, 外資黃金交叉次數, 投信黃金交叉次數", {"2330", 1, 1, 1}, {"1301", 1, 1, 1}, {"2303", 1, 1, 1})
-        Seed(C, "View_chips5table", "代號, 集中度1日, 集中度5日, 集中度10日, 集中度20日, 集中度60日", {"2330", 5, 5, 5, 5, 5}, {"1301", 5, 5, 5, 5, 5}, {"2303", -1, -1, -1, -1, -1})
-        Seed(C, "trend", "名稱, 代號, 一日漲幅", {"台積電", "2330", 1.0}, {"聯電", "2303", 5.0}, {"台塑", "1301", 3.0})
-        Seed(C, "linedaytotol", "股票名稱, 股票代號, 今日成交價, 五日均線", {"台積電", "2330", 10, 9}, {"聯電", "2303", 10, 11}, {"台塑", "1301", 10, 10})
-        Seed(C, "win", "股票名稱, 股票代號, 均價黃金交叉次數, 站上均價數, 日期", {"台積電", "2330", 2, 1, 20220301}, {"聯電", "2303", 9, 1, 20220302}, {"台塑", "1301", 5, 1, 20220302}, {"台積電", "2330", 2, 0, 20220302})
-        Seed("stockchange", "financesum", "名稱, 代號, EPS累計, EPS累計上季, 總量, 日期", {"台積電", "2330", 10, 8, 5000, 202201}, {"聯電", "2303", 5, 3, 2000, 202201}, {"台塑", "1301", 7, 1, 500, 202201}, {"鴻海", "2317", 9, 9, 9000, 202104})
-        Seed(C, "View_line10", "名稱, 代號, 成交價", {"台積電", "2330", 1}, {"台積電", "2330", 2}, {"聯電", "2303", 1}, {"台積電", "2330", 3})
-        Seed(C, "View_計算均價站上個數1", "股票名稱, 股票代號", {"台積電", "2330"}, {"聯電", "2303"}, {"台積電", "2330"}, {"台塑", "1301"}, {"聯電", "2303"}, {"聯電", "2303"})
-        Seed(C, "winnewdatechange", "股票名稱, 股票代號, 總量, 近4期均價合計, 近4期均量合計", {"台積電", "2330", 500, 3, 1}, {"聯電", "2303", 300, 1, 3}, {"台塑", "1301", 50, 9, 9})
-        Seed(C, "View_day1winnew", "股票代號, 股票名稱, 三大法人1黃金交叉次數, 外資1黃金交叉次數, 投信1黃金交叉次數", {"2330", "台積電", 3, 1, 2}, {"2303", "聯電", 1, 3, 1}, {"1301", "台塑", 2, 2, 3})
+        Db.Seed(C, "avggold", "股票代號, 股票名稱, 日期, 均價黃金交叉次數, 均量黃金交叉次數, 產業分類, 交易所分類, 股本億", {"2330", "台積電", 20220302, 2, 4, "半導體", "上市", 100}, {"1301", "台塑", 20220302, 5, 1, "塑膠", "上市", 50}, {"2303", "聯電", 20220302, 9, 2, "半導體", "上市", 80})
+        Db.Seed(C, "winnew", "股票代號, 股票名稱, 均價黃金交叉次數, 均量黃金交叉次數, 站均, macd, 產業分類, 交易所分類", {2330, "台積電", 2, 4, 8, 1, "半導體", "上市"}, {1301, "台塑", 5, 1, 5, 1, "塑膠", "上市"}, {2303, "聯電", 9, 2, 1, 1, "半導體", "上市"})
+        Db.Seed(C, "View_basicinfo", "代號, 名稱, 總量", {"2330", "台積電", 500}, {"1301", "台塑", 50}, {"2303", "聯電", 300})
+        Db.Seed(C, "View_stockchange", "代號, 名稱, 總量", {"2330", "台積電", 500}, {"1301", "台塑", 50}, {"2303", "聯電", 300})
+        Db.Seed(C, "View_value", "代號", {"2330"}, {"1301"}, {"2303"})
+        Db.Seed(C, "day1macd", "股票代號, macd", {"2330", 1}, {"1301", 1}, {"2303", 1})
+        Db.Seed(C, "day1kd", "股票代號, k9, 週k9, 月k9", {"2330", 10, 10, 10}, {"1301", 10, 10, 10}, {"2303", 20, 20, 20})
+        Db.Seed(C, "linedaysort", "代號, 站均", {"2330", 8}, {"1301", 5}, {"2303", 1})
+        Db.Seed(C, "avggold三大法人", "股票代號, 三大法人黃金交叉次數, 外資黃金交叉次數, 投信黃金交叉次數", {"2330", 1, 1, 1}, {"1301", 1, 1, 1}, {"2303", 1, 1, 1})
+        Db.Seed(C, "View_chips5table", "代號, 集中度1日, 集中度5日, 集中度10日, 集中度20日, 集中度60日", {"2330", 5, 5, 5, 5, 5}, {"1301", 5, 5, 5, 5, 5}, {"2303", -1, -1, -1, -1, -1})
+        Db.Seed(C, "trend", "名稱, 代號, 一日漲幅", {"台積電", "2330", 1.0}, {"聯電", "2303", 5.0}, {"台塑", "1301", 3.0})
+        Db.Seed(C, "linedaytotol", "股票名稱, 股票代號, 今日成交價, 五日均線", {"台積電", "2330", 10, 9}, {"聯電", "2303", 10, 11}, {"台塑", "1301", 10, 10})
+        Db.Seed(C, "win", "股票名稱, 股票代號, 均價黃金交叉次數, 站上均價數, 日期", {"台積電", "2330", 2, 1, 20220301}, {"聯電", "2303", 9, 1, 20220302}, {"台塑", "1301", 5, 1, 20220302}, {"台積電", "2330", 2, 0, 20220302})
+        Db.Seed("stockchange", "financesum", "名稱, 代號, EPS累計, EPS累計上季, 總量, 日期", {"台積電", "2330", 10, 8, 5000, 202201}, {"聯電", "2303", 5, 3, 2000, 202201}, {"台塑", "1301", 7, 1, 500, 202201}, {"鴻海", "2317", 9, 9, 9000, 202104})
+        Db.Seed(C, "View_line10", "名稱, 代號, 成交價", {"台積電", "2330", 1}, {"台積電", "2330", 2}, {"聯電", "2303", 1}, {"台積電", "2330", 3})
+        Db.Seed(C, "View_計算均價站上個數1", "股票名稱, 股票代號", {"台積電", "2330"}, {"聯電", "2303"}, {"台積電", "2330"}, {"台塑", "1301"}, {"聯電", "2303"}, {"聯電", "2303"})
+        Db.Seed(C, "winnewdatechange", "股票名稱, 股票代號, 總量, 近4期均價合計, 近4期均量合計", {"台積電", "2330", 500, 3, 1}, {"聯電", "2303", 300, 1, 3}, {"台塑", "1301", 50, 9, 9})
+        Db.Seed(C, "View_day1winnew", "股票代號, 股票名稱, 三大法人1黃金交叉次數, 外資1黃金交叉次數, 投信1黃金交叉次數", {"2330", "台積電", 3, 1, 2}, {"2303", "聯電", 1, 3, 1}, {"1301", "台塑", 2, 2, 3})
         For n = 2 To 5
-            Seed(C, "View_day" & n & "winnew", "股票代號, 三大法人" & n & "黃金交叉次數, 外資" & n & "黃金交叉次數, 投信" & n & "黃金交叉次數", {"2330", 0, 0, 0}, {"2303", 0, 0, 0}, {"1301", 0, 0, 0})
+            Db.Seed(C, "View_day" & n & "winnew", "股票代號, 三大法人" & n & "黃金交叉次數, 外資" & n & "黃金交叉次數, 投信" & n & "黃金交叉次數", {"2330", 0, 0, 0}, {"2303", 0, 0, 0}, {"1301", 0, 0, 0})
         Next
-        Seed(C, "basicinfo", "代號, 日期", {"2330", 20220301}, {"2330", 20220302})
-        Seed(C, "obvdatechange", "名稱, 代號, 總量, 日期, 近1期obv, 近4期obv合計", {"台積電", "2330", 500, 20220302, 20, 5}, {"聯電", "2303", 300, 20220302, 40, 9}, {"台塑", "1301", 50, 20220302, 90, 1}, {"台積電", "2330", 500, 20220301, 90, 7})
-        Seed(C, "obvday34avg", "代號, 日期, day34avg", {"2330", 20220302, 10}, {"2303", 20220302, 10}, {"1301", 20220302, 10})
-        Seed(C, "RSVdate", "名稱, 代號, 日期, 總量, 當日J值", {"台積電", "2330", 20220302, 500, 10}, {"台積電", "2330", 20220301, 500, 20}, {"聯電", "2303", 20220302, 500, 60}, {"台塑", "1301", 20220302, 50, 10}, {"鴻海", "2317", 20220302, 500, 30})
-        Seed(C, "macdchartable", "股票代號, 日期, macd", {"2330", 20220302, 3}, {"2330", 20220301, 1}, {"2303", 20220302, 2}, {"1301", 20220302, 1}, {"2317", 20220302, 4})
-        Seed(C, "rsvjasc", "代號, J值day1, J值day2, J值day3, J值過高, 當日J值一", {"2330", 1, 1, 1, 0, 10}, {"2317", -1, 1, 1, 2, 30}, {"2303", 1, 1, 1, 1, 90})
+        Db.Seed(C, "basicinfo", "代號, 日期", {"2330", 20220301}, {"2330", 20220302})
+        Db.Seed(C, "obvdatechange", "名稱, 代號, 總量, 日期, 近1期obv, 近4期obv合計", {"台積電", "2330", 500, 20220302, 20, 5}, {"聯電", "2303", 300, 20220302, 40, 9}, {"台塑", "1301", 50, 20220302, 90, 1}, {"台積電", "2330", 500, 20220301, 90, 7})
+        Db.Seed(C, "obvday34avg", "代號, 日期, day34avg", {"2330", 20220302, 10}, {"2303", 20220302, 10}, {"1301", 20220302, 10})
+        Db.Seed(C, "RSVdate", "名稱, 代號, 日期, 總量, 當日J值", {"台積電", "2330", 20220302, 500, 10}, {"台積電", "2330", 20220301, 500, 20}, {"聯電", "2303", 20220302, 500, 60}, {"台塑", "1301", 20220302, 50, 10}, {"鴻海", "2317", 20220302, 500, 30})
+        Db.Seed(C, "macdchartable", "股票代號, 日期, macd", {"2330", 20220302, 3}, {"2330", 20220301, 1}, {"2303", 20220302, 2}, {"1301", 20220302, 1}, {"2317", 20220302, 4})
+        Db.Seed(C, "rsvjasc", "代號, J值day1, J值day2, J值day3, J值過高, 當日J值一", {"2330", 1, 1, 1, 0, 10}, {"2317", -1, 1, 1, 2, 30}, {"2303", 1, 1, 1, 1, 90})
     End Sub
 
     <Fact>
@@ -197,8 +189,8 @@ Public Class PricepickingChartTests
     <Fact>
     Public Sub WatchListsTakeGridRowsAndJoinWinnew()
         SeedOpening()
-        Seed("stockchangedate", "trend", "名稱, 代號, 一日漲幅", {"台積電", "2330", 1.0}, {"聯電", "2303", 5.0}, {"台塑", "1301", 3.0})
-        Seed("stockchangedate", "winnew", "股票代號, 股票名稱, 均價黃金交叉次數", {2330, "台積電", 2}, {1301, "台塑", 5}, {2303, "聯電", 9})
+        Db.Seed("stockchangedate", "trend", "名稱, 代號, 一日漲幅", {"台積電", "2330", 1.0}, {"聯電", "2303", 5.0}, {"台塑", "1301", 3.0})
+        Db.Seed("stockchangedate", "winnew", "股票代號, 股票名稱, 均價黃金交叉次數", {2330, "台積電", 2}, {1301, "台塑", 5}, {2303, "聯電", 9})
         For Each p In Pages
             Db.Exec("stockchangedate", "DELETE FROM incomechar3; DELETE FROM incomechar5")
             Dim b As New Browser()

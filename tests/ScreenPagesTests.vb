@@ -12,7 +12,7 @@ Friend Module Screens
         New Object() {"鴻海", "2317", "電子", 1386, 2, 0, 1, 1, 3, 1, 1, 1, 1, 2, 2},
         New Object() {"台塑", "1301", "塑膠", 636, -1, 3, 1, 1, 1, 0, 0, 0, 0, 0, 0}}
 
-    Public Sub Seed()
+    Public Sub SeedStocks()
         GoldenCross1InfoTests.SeedStockList()
         Db.Exec("stockchangedate", "DELETE FROM win; DELETE FROM winnew; DELETE FROM View_stockchange; DELETE FROM View_basicinfo; DELETE FROM View_value; " &
                 "DELETE FROM View_chips5table; DELETE FROM avggold融資券; DELETE FROM View_weekequity; DELETE FROM linedaysort; DELETE FROM day1macd; DELETE FROM day1kd; DELETE FROM 主力加法人佔股本比彙總; DELETE FROM todaydi; DELETE FROM trend")
@@ -57,7 +57,7 @@ Public Class TodayDmiTests
     Private Const Page As String = "todaydmi.aspx"
 
     Private Shared Sub SeedDmi()
-        Screens.Seed()
+        Screens.SeedStocks()
         Db.Exec("stockchangedate", "DELETE FROM avggold三大法人; DELETE FROM todaydmistep1")
         For Each s In {({"台積電", "2330", "10"}), ({"聯電", "2303", "30"}), ({"鴻海", "2317", "20"}), ({"台塑", "1301", Nothing})}
             Db.Exec("stockchangedate", "INSERT INTO avggold三大法人 (股票名稱, 股票代號, 三大法人黃金交叉次數) VALUES (@p0, @p1, 1)", s(0), s(1))
@@ -103,7 +103,7 @@ Public Class FinancingBillsCountTests
 
     ''' <summary>Margin-use counts: 聯電 ranks first by 資使用率 crosses, 鴻海 by 券資比 crosses.</summary>
     Private Shared Sub SeedMargins()
-        Screens.Seed()
+        Screens.SeedStocks()
         Db.Exec("stockchangedate", "DELETE FROM View_avg資使用率count; DELETE FROM View_avg券使用率count; DELETE FROM View_avg券資比count; DELETE FROM View_financingbills")
         For Each s In {({"台積電", "2330", "4", "1", "5"}), ({"聯電", "2303", "8", "2", "1"}), ({"鴻海", "2317", "2", "6", "9"}), ({"台塑", "1301", "1", "3", "0"})}
             Db.Exec("stockchangedate", "INSERT INTO View_avg資使用率count (名稱, 代號, 資使用率黃金交叉次數) VALUES (@p0, @p1, @p2); INSERT INTO View_avg券使用率count (代號, 券使用率黃金交叉次數) VALUES (@p1, 0); " &
@@ -265,7 +265,7 @@ End Class
 Public Class WebForm1Tests
     <Fact>
     Public Sub EachListFillsTheNameAndTheLinks()
-        Screens.Seed()
+        Screens.SeedStocks()
         Db.Exec("stockchangedate", "DELETE FROM trend; INSERT INTO trend (名稱, 代號, 一日漲幅) VALUES (N'鴻海', N'2317', 3), (N'台塑', N'1301', 4); UPDATE View_basicinfo SET 漲幅 = 代號")
         Dim b As New Browser()
         b.Get("WebForm1.aspx")

@@ -164,6 +164,15 @@ Public Module Db
         End Using
     End Sub
 
+    ''' <summary>Empties the table, then inserts each row's values into the columns named (comma-separated).</summary>
+    Public Sub Seed(catalog As String, table As String, columns As String, ParamArray rows As IEnumerable())
+        Exec(catalog, "DELETE FROM [" & table & "]")
+        Dim values = String.Join(", ", columns.Split(","c).Select(Function(c, i) "@p" & i))
+        For Each r In rows
+            Exec(catalog, "INSERT INTO [" & table & "] (" & columns & ") VALUES (" & values & ")", r.Cast(Of Object)().ToArray())
+        Next
+    End Sub
+
     Public Function Query(catalog As String, sql As String, ParamArray values() As Object) As DataTable
         Using c = Connect(catalog), cmd As New SqlCommand(sql, c)
             For i = 0 To values.Length - 1

@@ -7,9 +7,9 @@ Public Class WinnewdatechartTests
     ''' <summary>A GridView2 (winnew by golden crosses) of 聯電, 台塑, 台積電, and winnewdate rows: 台積電 k = 1, 2, 3 on 0228, 0301, 0302; 聯電 k = 7, 8 on 0301, 0302.</summary>
     Private Shared Sub SeedPage()
         PricepickingChartTests.SeedOpening()
-        PricepickingChartTests.Seed("stockchangedate", "winnew", "股票代號, 股票名稱, 均價黃金交叉次數, 均量黃金交叉次數", {2330, "台積電", 2, 4}, {1301, "台塑", 5, 1}, {2303, "聯電", 9, 2})
+        Db.Seed("stockchangedate", "winnew", "股票代號, 股票名稱, 均價黃金交叉次數, 均量黃金交叉次數", {2330, "台積電", 2, 4}, {1301, "台塑", 5, 1}, {2303, "聯電", 9, 2})
         Dim rows = {({"台積電", 2330, 20220228, 1}), ({"台積電", 2330, 20220301, 2}), ({"聯電", 2303, 20220301, 7}), ({"台積電", 2330, 20220302, 3}), ({"聯電", 2303, 20220302, 8})}
-        PricepickingChartTests.Seed("stockchangedate", "winnewdate", "股票名稱, 股票代號, 日期, 站均, 均價黃金交叉次數, 均量黃金交叉次數, 三大法人黃金交叉次數, 外資黃金交叉次數, 投信黃金交叉次數, 資使用率, 券使用率, 券資比, 資使用率黃金交叉次數, 券使用率黃金交叉次數, 券資比黃金交叉次數",
+        Db.Seed("stockchangedate", "winnewdate", "股票名稱, 股票代號, 日期, 站均, 均價黃金交叉次數, 均量黃金交叉次數, 三大法人黃金交叉次數, 外資黃金交叉次數, 投信黃金交叉次數, 資使用率, 券使用率, 券資比, 資使用率黃金交叉次數, 券使用率黃金交叉次數, 券資比黃金交叉次數",
             rows.Select(Function(r) New Object() {r(0), r(1), r(2), r(3), r(3) + 1, r(3) + 2, 10 * r(3), 10 * r(3) + 1, 10 * r(3) + 2, 100 * r(3), 100 * r(3) + 1, 100 * r(3) + 2, 1000 * r(3), 1000 * r(3) + 1, 1000 * r(3) + 2}).ToArray())
     End Sub
 
@@ -75,7 +75,7 @@ Public Class WinnewdatechartTests
     Public Sub ScreensFillGridViewone()
         PricepickingChartTests.SeedOpening()
         PricepickingChartTests.SeedScreens()
-        PricepickingChartTests.Seed("stockchangedate", "winnewdatechange1", "股票名稱, 股票代號, 總量, 近5期均價合計, 近6期均價合計, 近7期均價合計, 近8期均價合計, 近5期均量合計, 近6期均量合計, 近7期均量合計, 近8期均量合計",
+        Db.Seed("stockchangedate", "winnewdatechange1", "股票名稱, 股票代號, 總量, 近5期均價合計, 近6期均價合計, 近7期均價合計, 近8期均價合計, 近5期均量合計, 近6期均量合計, 近7期均量合計, 近8期均量合計",
             {"台積電", "2330", 500, 1, 2, 1, 2, 2, 1, 2, 1}, {"聯電", "2303", 300, 2, 1, 2, 1, 1, 2, 1, 2}, {"台塑", "1301", 50, 9, 9, 9, 9, 9, 9, 9, 9})
         Dim tsmcFirst = "台積電,聯電", umcFirst = "聯電,台積電"
         Dim screens = {
