@@ -74,7 +74,7 @@ Public Class Browser
             Dim name = Attr(m.Value, "name")
             If name Is Nothing OrElse type = "submit" OrElse type = "button" OrElse type = "image" Then Continue For
             If (type = "checkbox" OrElse type = "radio") AndAlso Not m.Value.Contains("checked") Then Continue For
-            f(name) = If(Attr(m.Value, "value"), "")
+            f(name) = If(Attr(m.Value, "value"), If(type = "checkbox" OrElse type = "radio", "on", ""))
         Next
         For Each m As Match In Regex.Matches(Html, "<select\b[^>]*>(.*?)</select>", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
             Dim options = Regex.Matches(m.Groups(1).Value, "<option\b[^>]*>", RegexOptions.IgnoreCase)
