@@ -263,3 +263,122 @@ Public Class PricepickingTests
         Assert.Equal(4, b.Grid("GridViewone").Count)
     End Sub
 End Class
+
+''' <summary>The queries of pricepicking1 and pricepicking3 that differ from pricepicking's.</summary>
+Public Class Pricepicking1And3Tests
+    <Fact>
+    Public Sub WideThresholdScreensAndVolumeRankings()
+        SeedMarket()
+        Seed("winnewdatechange", "股票名稱, 股票代號, 總量, 近4期均價合計, 近4期均量合計", "台積電|2330|5000|3|9", "聯電|2303|3000|8|1", "鴻海|2317|1000|5|5", "台塑|1301|999|100|100")
+        Seed("View_day1winnew", "股票代號, 股票名稱, 三大法人1黃金交叉次數, 外資1黃金交叉次數, 投信1黃金交叉次數", "2330|台積電|3|1|2", "2303|聯電|2|3|1", "2317|鴻海|1|2|3")
+        For n = 2 To 5
+            Seed("View_day" & n & "winnew", String.Format("股票代號, 三大法人{0}黃金交叉次數, 外資{0}黃金交叉次數, 投信{0}黃金交叉次數", n), "2330|0|0|0", "2303|0|0|0", "2317|1|1|1")
+        Next
+        Dim f = Boxes("總量", "100", "daymacd", "0", "daykd", "50", "weekkd", "0", "monthkd", "50", "crossprice", "0", "crossamount", "0", "three", "0", "three投", "0", "three外", "0", "chips1", "0", "chips60", "5")
+        Dim b As New Browser()
+        For Each p In {"pricepicking1", "pricepicking3"}
+            b.Get(p & ".aspx")
+            For Each c In {("Button141", "macd", "2", "鴻海|台積電|聯電"), ("Button143", "均量黃金交叉次數", "4", "聯電|台積電"), ("Button142", "集中度1日", "0", "聯電|台積電")}
+                f("mysort1") = c.Item2
+                f("crossprice") = c.Item3
+                b.Click(c.Item1, f)
+                Assert.Equal(p & c.Item1 & ":" & c.Item4, p & c.Item1 & ":" & String.Join("|", Col(b, "GridViewone")))
+            Next
+            For Each c In {("Button155", "1000", "聯電|鴻海|台積電"), ("Button155", "3000", "聯電|台積電"), ("Button156", "1000", "台積電|鴻海|聯電"),
+                           ("Button157", "0", "台積電|聯電|鴻海"), ("Button158", "0", "聯電|台積電|鴻海"), ("Button159", "0", "台積電|鴻海|聯電")}
+                b.Click(c.Item1, Boxes("總量", c.Item2))
+                Assert.Equal(p & c.Item1 & ":" & c.Item3, p & c.Item1 & ":" & String.Join("|", Col(b, "GridViewone")))
+            Next
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Button144SavesEveryRowOfTheGridPageAndMyselfselectListsThem()
+        SeedMarket()
+        Dim b As New Browser()
+        For Each p In {"pricepicking1", "pricepicking3", "kdj"}
+            Db.Exec("stockchangedate", "DELETE FROM incomechar5")
+            b.Get(p & ".aspx")
+            b.Click("Button140", Boxes("kind", "半導體"))
+            b.Click("Button144", Boxes("topno1", "0", "DropDownList2", "5"))
+            Assert.Contains("win加入自選股的整批建檔完成,資料巳寫入自選股5", b.Html)
+            Dim saved = Db.Query("stockchangedate", "SELECT 名稱, 代號 FROM incomechar5 ORDER BY 識別碼").Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "|" & r(1))
+            Assert.Equal({"台積電|2330", "聯電|2303"}, saved.ToArray())
+            If p = "kdj" Then Continue For
+            b.Click("myselfselect", Boxes("DropDownList3", "incomechar5"))
+            Assert.Equal({"台積電", "聯電"}, Col(b, "GridViewone"))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub InstitutionalFlowChartsOnPricepicking3FollowTheSelectedRow()
+        SeedMarket()
+        Seed("View_poem1_stock", "識別碼, 時間戳記", "1|20220301", "2|20220302")
+        Seed("標準差資訊2法人", "代號, 日期, 名稱, 五十日三大法人, 三大法人上限, 三大法人下限, 五十日投信, 投信上限, 投信下限, 五十日外資, 外資上限, 外資下限",
+             "2330|20220225|台積電|1|2|-2|3|6|-6|5|9|-9", "2330|20220301|台積電|2|4|-4|6|12|-12|10|18|-18", "2330|20220302|台積電|3|6|-6|9|18|-18|15|27|-27", "2317|20220302|鴻海|7|8|-8|9|10|-10|11|12|-12")
+        Seed("threemasternumber", "代號, 日期, 三大法人, 投信, 外資", "2330|20220225|100|30|50", "2330|20220301|200|60|100", "2330|20220302|300|90|150", "2317|20220302|70|80|90")
+        Dim b As New Browser()
+        Dim pts = Function(s As String) String.Join(" ", b.ChartPoints(s).Select(Function(p) String.Join("|", p)))
+        Dim title = Function() Net.WebUtility.HtmlDecode(Text.RegularExpressions.Regex.Match(b.Html, "charttitle"">([^<]*)<").Groups(1).Value)
+        b.Get("pricepicking3.aspx")
+        Assert.Equal("20220301", b.Field("起日"))
+        b.Click("計算56", Boxes("TextBox1", "台積電"))
+        Assert.Equal({"1|200 2|300", "1|2 2|3", "1|4 2|6", "1|-4 2|-6"}, {pts("Series1"), pts("Series2"), pts("Series3"), pts("Series4")})
+        Assert.Equal("台積電 (三大法人買賣超張數 標準差1.5倍)", title())
+        Assert.Equal({"200", "300"}, Col(b, "GridView3", 3))
+        b.Click("計算57")
+        Assert.Equal({"1|60 2|90", "1|6 2|9", "1|-12 2|-18"}, {pts("Series1"), pts("Series2"), pts("Series4")})
+        Assert.Contains("<caption>Series1 投信</caption>", b.Html)
+        Assert.Equal("台積電 投信買賣超張數 標準差1.5倍", title())
+        Assert.Equal({"60", "90"}, Col(b, "GridView3", 3))
+        b.Click("計算58")
+        Assert.Equal({"1|100 2|150", "1|10 2|15", "1|18 2|27"}, {pts("Series1"), pts("Series2"), pts("Series3")})
+        Assert.Equal("台積電 外資買賣超張數 標準差1.5倍", title())
+        b.PostEvent("GridView2", "Select$3")
+        Assert.Equal("鴻海", b.Field("TextBox1"))
+        Assert.Equal("1|90", pts("Series1"))
+        Assert.Equal("鴻海 外資買賣超張數 標準差1.5倍", title())
+        b.Click("Button148")
+        Assert.Equal({"鴻海"}, Col(b, "GridViewone"))
+    End Sub
+End Class
+
+''' <summary>kdj's own screens: KDJ ranges computed from the nine-day high and low, the cross-count screens on win, the industry search on winnew.</summary>
+Public Class KdjTests
+    Private Const Page As String = "kdj.aspx"
+
+    <Fact>
+    Public Sub KdjRangeScreens()
+        SeedMarket()
+        ' Price, 9-day high 110 / low 10, yesterday's k9 and d9, today's k9: J = 3K − 2D with K = prevK·2/3 + RSV/3, D = prevD·2/3 + k9/3.
+        Seed("day9max", "代號, 名稱, 九日內最高價", "2330|台積電|110", "2303|聯電|110", "2317|鴻海|110", "1301|台塑|110")
+        Seed("day9min", "代號, 九日內最低價", "2330|10", "2303|10", "2317|10", "1301|10")
+        Seed("today前一天kd", "股票代號, k9, d9", "2330|30|30", "2303|15|15", "2317|60|30", "1301|90|90")
+        Seed("todaykd", "股票代號, k9, d9", "2330|30|40", "2303|24|20", "2317|30|50", "1301|105|60")
+        Dim b As New Browser()
+        b.Get(Page)
+        b.Click("Button141", Boxes("總量", "0", "當日k下限", "0", "當日k上限", "100", "當日d下限", "0", "當日d上限", "100", "當日j下限", "0", "當日j上限", "70"))
+        Assert.Equal({"台積電|40|30|60", "聯電|20|18|24"}, b.Grid("GridViewone").Select(Function(r) r(1) & "|" & r(13) & "|" & r(14) & "|" & r(15)).ToArray())
+        b.Click("Button141", Boxes("當日k上限", "25"))
+        Assert.Equal({"聯電"}, Col(b, "GridViewone"))
+        For Each c In {("Button153", "聯電"), ("Button154", ""), ("Button155", "台積電"), ("Button156", "鴻海"), ("Button157", "台塑")}
+            b.Click(c.Item1)
+            Assert.Equal(c.Item1 & ":" & c.Item2, c.Item1 & ":" & String.Join("|", Col(b, "GridViewone")))
+        Next
+        b.Click("Button156", Boxes("總量", "1000"))
+        Assert.Empty(b.Grid("GridViewone"))
+    End Sub
+
+    <Fact>
+    Public Sub WinScreensAndIndustrySearch()
+        SeedMarket()
+        Dim b As New Browser()
+        b.Get(Page)
+        b.Click("Button143", Boxes("crossprice", "3", "crossamount", "0", "three", "0", "three投", "0", "three外", "0"))
+        Assert.Equal({"台積電|20220301", "聯電|20220302", "鴻海|20220302", "台積電|20220302"}, b.Grid("GridViewone").Select(Function(r) r(1) & "|" & r(30)).ToArray())
+        b.Click("Button142", Boxes("chips1", "0", "chips60", "5"))
+        Assert.Equal({"台積電|20220302", "台積電|20220301", "聯電|20220302"}, b.Grid("GridViewone").Select(Function(r) r(1) & "|" & r(30)).ToArray())
+        b.Click("Button140", Boxes("kind", "上"))
+        Assert.Equal({"台積電", "台塑", "聯電", "鴻海"}, Col(b, "GridViewone"))
+    End Sub
+End Class

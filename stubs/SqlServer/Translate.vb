@@ -221,6 +221,7 @@ Public Module Sql
         Pivot(t)
         TopToLimit(t)
         Concatenation(t, ctx)
+        NumericComparisons(t, ctx)
         Return Emit(t)
     End Function
 
@@ -445,6 +446,21 @@ Public Module Sql
             Else
                 results(i) = If(lc = "N"c OrElse rc = "N"c, "N"c, "U"c)
             End If
+        Next
+    End Sub
+
+    ' A text parameter compared with a computed (non-text) expression, e.g. ROUND(...) >= @p: SQL Server
+    ' converts the nvarchar to the expression's number type; SQLite would compare a number with text.
+    Private Sub NumericComparisons(t As List(Of Tok), ctx As SqlContext)
+        Dim used = New HashSet(Of String)(t.Where(Function(x) x.IsName).Select(Function(x) x.Text), StringComparer.OrdinalIgnoreCase)
+        Dim d As Double, v As Object = Nothing
+        For i = t.Count - 1 To 2 Step -1
+            If t(i).Kind <> TK.Param OrElse Not t(i - 1).Is("=", "<>", "!=", "<", ">", "<=", ">=") OrElse Not t(i - 2).Is(")") Then Continue For
+            If ctx.Params Is Nothing OrElse Not ctx.Params.TryGetValue(t(i).Text, v) OrElse Not TypeOf v Is String Then Continue For
+            If Not Double.TryParse(CStr(v), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, d) Then Continue For
+            If OperandClass(t, OperandStart(t, i - 2), i - 2, ctx, used) = "T"c Then Continue For
+            t.InsertRange(i, {New Tok(TK.Word, "CAST"), New Tok(TK.Op, "(")})
+            t.InsertRange(i + 3, {New Tok(TK.Word, "AS"), New Tok(TK.Word, "REAL"), New Tok(TK.Op, ")")})
         Next
     End Sub
 
