@@ -5,19 +5,12 @@ Imports Xunit
 Public Class PricepickingChartTests
     Private Shared ReadOnly Pages As String() = {"pricepicking2.aspx", "pricepicking4.aspx"}
 
-    ''' <summary>Empties the table, then inserts each row's values into the given columns.</summary>
     Public Shared Function Column(b As Browser, grid As String, index As Integer) As String()
         Return b.Grid(grid).Select(Function(r) r(index)).ToArray()
     End Function
 
     Public Shared Function Points(b As Browser, series As String) As String()
         Return b.ChartPoints(series).Select(Function(p) String.Join("|", p)).ToArray()
-    End Function
-
-    ''' <summary>The redirect target, percent-escapes and raw UTF-8 (as Mono writes it) both decoded.</summary>
-    Public Shared Function Location(b As Browser) As String
-        Dim raw = b.Response.Headers.Location.OriginalString
-        Return Uri.UnescapeDataString(Text.Encoding.UTF8.GetString(Text.Encoding.GetEncoding(28591).GetBytes(raw)))
     End Function
 
     Public Shared Function Title(b As Browser) As String
@@ -64,11 +57,11 @@ Public Class PricepickingChartTests
             Dim b As New Browser()
             b.Get(p)
             b.Click("Button137")
-            Assert.Equal("http://203.0.113.10:8888/fishnew5/trend.aspx?stockname=台積電", Location(b))
+            Assert.Equal("http://203.0.113.10:8888/fishnew5/trend.aspx?stockname=台積電", b.Location())
             b.Get(p)
             b.Click("Button3", New Dictionary(Of String, String) From {{"TextBox1", "聯電"}})
             b.Click("Button137")
-            Assert.Equal("http://203.0.113.10:8888/fishnew5/trend.aspx?stockname=聯電", Location(b))
+            Assert.Equal("http://203.0.113.10:8888/fishnew5/trend.aspx?stockname=聯電", b.Location())
 
             b.Get(p)
             b.Click("計算57", New Dictionary(Of String, String) From {{"TextBox1", "台積電"}})

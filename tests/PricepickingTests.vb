@@ -11,16 +11,12 @@ Public Module Picking
     End Function
 
     ''' <summary>Replaces the rows of a table in stockchangedate; each row is its values in column order, separated by |, empty for NULL.</summary>
-    Public Sub Seed(table As String, cols As String, ParamArray rows() As String)
+    Public Sub SeedTable(table As String, cols As String, ParamArray rows() As String)
         SeedIn("stockchangedate", table, cols, rows)
     End Sub
 
     Public Sub SeedIn(catalog As String, table As String, cols As String, ParamArray rows() As String)
-        Db.Exec(catalog, "DELETE FROM " & table)
-        Dim holders = String.Join(", ", Enumerable.Range(0, cols.Split(","c).Length).Select(Function(i) "@p" & i))
-        For Each r In rows
-            Db.Exec(catalog, "INSERT INTO " & table & " (" & cols & ") VALUES (" & holders & ")", r.Split("|"c).Select(Function(v) If(v = "", Nothing, CObj(v))).ToArray())
-        Next
+        Db.Seed(catalog, table, cols, rows.Select(Function(r) r.Split("|"c).Select(Function(v) If(v = "", Nothing, CObj(v)))).ToArray())
     End Sub
 
     ''' <summary>Cell n of each data row of a grid.</summary>
@@ -35,23 +31,23 @@ Public Module Picking
     ''' <summary>Month 202203, season 202201; the gain list (trend) 聯電, 台積電, 台塑, 鴻海; and the indicator tables the screens join.</summary>
     Public Sub SeedMarket()
         GoldenCross1InfoTests.SeedStockList()
-        Seed("avggold", "股票代號, 股票名稱, 均價黃金交叉次數, 均量黃金交叉次數, 產業分類, 交易所分類, 股本億, 日期",
+        SeedTable("avggold", "股票代號, 股票名稱, 均價黃金交叉次數, 均量黃金交叉次數, 產業分類, 交易所分類, 股本億, 日期",
              "2330|台積電|9|2|半導體業|上市|2593|20220302", "2303|聯電|5|7|半導體業|上市|1246|20220302", "2317|鴻海|3|4|其他電子業|上市|1386|20220302", "1301|台塑|1|1|塑膠工業|上櫃|636|20220302")
-        Seed("trend", "代號, 名稱, 一日漲幅, 一日成交價, 產業分類, 交易所分類", "2330|台積電|1.5|600|半導體業|上市", "2303|聯電|3.2|50|半導體業|上市", "2317|鴻海|-0.5|100|其他電子業|上市", "1301|台塑|0.8|90|塑膠工業|上櫃")
-        Seed("View_basicinfo", "代號, 名稱, 成交價, 漲幅, 總量", "2330|台積電|70|1.5|5000", "2303|聯電|40|3.2|3000", "2317|鴻海|100|-0.5|800", "1301|台塑|100|0.8|50")
-        Seed("View_stockchange", "代號, 名稱, 成交價, 漲幅, 總量", "2330|台積電|600|1.5|5000", "2303|聯電|50|3.2|3000", "2317|鴻海|100|-0.5|800")
-        Seed("View_value", "代號, 本益比預估", "2330|15", "2303|10", "2317|12", "1301|20")
-        Seed("View_chips5table", "代號, 集中度1日, 集中度5日, 集中度10日, 集中度20日, 集中度60日", "2330|10|8|8|8|8", "2303|12|6|6|6|6", "2317|-1|4|4|4|4", "1301|1|1|1|1|1")
-        Seed("linedaysort", "代號, 站均", "2330|8", "2303|6", "2317|7", "1301|1")
-        Seed("day1macd", "股票代號, macd", "2330|1.5", "2303|0.5", "2317|2", "1301|-1")
-        Seed("day1kd", "股票代號, k9, 週k9, 月k9", "2330|60|55|70", "2303|80|60|65", "2317|90|40|80", "1301|20|10|30")
-        Seed("avggold三大法人", "股票代號, 三大法人黃金交叉次數, 投信黃金交叉次數, 外資黃金交叉次數", "2330|4|2|3", "2303|6|1|5", "2317|2|3|1", "1301|0|0|0")
+        SeedTable("trend", "代號, 名稱, 一日漲幅, 一日成交價, 產業分類, 交易所分類", "2330|台積電|1.5|600|半導體業|上市", "2303|聯電|3.2|50|半導體業|上市", "2317|鴻海|-0.5|100|其他電子業|上市", "1301|台塑|0.8|90|塑膠工業|上櫃")
+        SeedTable("View_basicinfo", "代號, 名稱, 成交價, 漲幅, 總量", "2330|台積電|70|1.5|5000", "2303|聯電|40|3.2|3000", "2317|鴻海|100|-0.5|800", "1301|台塑|100|0.8|50")
+        SeedTable("View_stockchange", "代號, 名稱, 成交價, 漲幅, 總量", "2330|台積電|600|1.5|5000", "2303|聯電|50|3.2|3000", "2317|鴻海|100|-0.5|800")
+        SeedTable("View_value", "代號, 本益比預估", "2330|15", "2303|10", "2317|12", "1301|20")
+        SeedTable("View_chips5table", "代號, 集中度1日, 集中度5日, 集中度10日, 集中度20日, 集中度60日", "2330|10|8|8|8|8", "2303|12|6|6|6|6", "2317|-1|4|4|4|4", "1301|1|1|1|1|1")
+        SeedTable("linedaysort", "代號, 站均", "2330|8", "2303|6", "2317|7", "1301|1")
+        SeedTable("day1macd", "股票代號, macd", "2330|1.5", "2303|0.5", "2317|2", "1301|-1")
+        SeedTable("day1kd", "股票代號, k9, 週k9, 月k9", "2330|60|55|70", "2303|80|60|65", "2317|90|40|80", "1301|20|10|30")
+        SeedTable("avggold三大法人", "股票代號, 三大法人黃金交叉次數, 投信黃金交叉次數, 外資黃金交叉次數", "2330|4|2|3", "2303|6|1|5", "2317|2|3|1", "1301|0|0|0")
         For Each t In {"avggold融資券", "View_weekequity", "主力加法人佔股本比彙總", "todaydi"}
             Db.Exec("stockchangedate", "DELETE FROM " & t)
         Next
-        Seed("winnew", "股票代號, 股票名稱, 均價黃金交叉次數, 均量黃金交叉次數, 站均, macd, 產業分類, 交易所分類, 股本億",
+        SeedTable("winnew", "股票代號, 股票名稱, 均價黃金交叉次數, 均量黃金交叉次數, 站均, macd, 產業分類, 交易所分類, 股本億",
              "2330|台積電|9|2|8|1.5|半導體業|上市|2593", "2303|聯電|5|7|6|0.5|半導體業|上市|1246", "2317|鴻海|3|4|7|2|其他電子業|上市|1386", "1301|台塑|5|1|1|-1|塑膠工業|上櫃|2000")
-        Seed("win", "股票名稱, 股票代號, 日期, 均價黃金交叉次數, 均量黃金交叉次數, 三大法人黃金交叉次數, 投信黃金交叉次數, 外資黃金交叉次數, macd, 日kd黃金交叉, 站上均價數, 集中度1日, 集中度5日, 集中度10日, 集中度20日, 集中度60日",
+        SeedTable("win", "股票名稱, 股票代號, 日期, 均價黃金交叉次數, 均量黃金交叉次數, 三大法人黃金交叉次數, 投信黃金交叉次數, 外資黃金交叉次數, macd, 日kd黃金交叉, 站上均價數, 集中度1日, 集中度5日, 集中度10日, 集中度20日, 集中度60日",
              "台積電|2330|20220302|9|2|4|2|3|1.5|3|5|10|8|8|8|8", "台積電|2330|20220301|8|2|4|2|3|0.1|1|5|10|8|8|8|8", "聯電|2303|20220302|5|7|6|1|5|0.5|2|4|12|6|6|6|6", "鴻海|2317|20220302|3|4|2|3|1|2|2|3|-1|4|4|4|4")
     End Sub
 
@@ -73,7 +69,7 @@ Public Class PricepickingTests
     <Fact>
     Public Sub OpeningFillsMonthSeasonAndTheGainListOnEachPage()
         SeedMarket()
-        Seed("View_poem1_stock", "識別碼, 時間戳記", "1|20220228", "2|20220302", "3|20220301")
+        SeedTable("View_poem1_stock", "識別碼, 時間戳記", "1|20220228", "2|20220302", "3|20220301")
         Dim b As New Browser()
         For Each p In {"pricepicking", "pricepicking1", "kdj", "pricepicking3"}
             b.Get(p & ".aspx")
@@ -103,18 +99,12 @@ Public Class PricepickingTests
         b.PostEvent("GridView2", "Select$3")
         b.Click("Button137")
         Assert.Equal(302, CInt(b.Response.StatusCode))
-        Assert.Equal("http://203.0.113.10:8888/fishnew5/trend.aspx?stockname=台積電", Redirected(b))
+        Assert.Equal("http://203.0.113.10:8888/fishnew5/trend.aspx?stockname=台積電", b.Location())
         b.Get(Page)
         b.Click("Button3", Boxes("TextBox1", "鴻海"))
         b.Click("Button137")
-        Assert.Equal("http://203.0.113.10:8888/fishnew5/trend.aspx?stockname=鴻海", Redirected(b))
+        Assert.Equal("http://203.0.113.10:8888/fishnew5/trend.aspx?stockname=鴻海", b.Location())
     End Sub
-
-    ''' <summary>The Location header's URL: Mono sends it as raw UTF-8, which HttpClient reads as Latin-1 and escapes.</summary>
-    Private Shared Function Redirected(b As Browser) As String
-        Dim latin1 = Uri.UnescapeDataString(b.Response.Headers.GetValues("Location").Single())
-        Return Text.Encoding.UTF8.GetString(Text.Encoding.GetEncoding("ISO-8859-1").GetBytes(latin1))
-    End Function
 
     <Fact>
     Public Sub HolderShareChartsOnPricepicking1AndKdjAsOnPricepicking()
@@ -144,7 +134,7 @@ Public Class PricepickingTests
     <Fact>
     Public Sub NameAndIndustrySearchesFillGridViewone()
         SeedMarket()
-        Seed("linedaytotol", "股票名稱, 股票代號, 今日成交價, 五日均線, 十日均線", "台積電|2330|600|590|610", "聯電|2303|50|49|48", "台塑|1301|90|95|90")
+        SeedTable("linedaytotol", "股票名稱, 股票代號, 今日成交價, 五日均線, 十日均線", "台積電|2330|600|590|610", "聯電|2303|50|49|48", "台塑|1301|90|95|90")
         Dim b As New Browser()
         b.Get(Page)
         b.Click("Button139", Boxes("TextBox1", "台"))
@@ -165,10 +155,10 @@ Public Class PricepickingTests
     <Fact>
     Public Sub ThresholdAndKdMacdScreensWith計算66Presets()
         SeedMarket()
-        Seed("basicinfo", "代號, 日期", "2330|20220301", "2330|20220302")
-        Seed("macdchartable", "股票代號, 日期, macd", "2330|20220302|1", "2303|20220302|0.2", "2317|20220302|1", "2330|20220301|2", "1301|20220228|1", "1301|20220302|1")
-        Seed("RSVdate", "代號, 日期, 名稱, 總量, 當日J值", "2330|20220302|台積電|5000|30", "2303|20220302|聯電|3000|45", "2317|20220302|鴻海|800|70", "2330|20220301|台積電|5000|20", "1301|20220228|台塑|5000|10", "1301|20220302|台塑|50|10")
-        Seed("rsvjasc", "代號, J值day1, J值day2, J值day3, J值過高", "2330|1|-1|1|5", "2303|1|1|1|-1", "1301|1|1|1|1")
+        SeedTable("basicinfo", "代號, 日期", "2330|20220301", "2330|20220302")
+        SeedTable("macdchartable", "股票代號, 日期, macd", "2330|20220302|1", "2303|20220302|0.2", "2317|20220302|1", "2330|20220301|2", "1301|20220228|1", "1301|20220302|1")
+        SeedTable("RSVdate", "代號, 日期, 名稱, 總量, 當日J值", "2330|20220302|台積電|5000|30", "2303|20220302|聯電|3000|45", "2317|20220302|鴻海|800|70", "2330|20220301|台積電|5000|20", "1301|20220228|台塑|5000|10", "1301|20220302|台塑|50|10")
+        SeedTable("rsvjasc", "代號, J值day1, J值day2, J值day3, J值過高", "2330|1|-1|1|5", "2303|1|1|1|-1", "1301|1|1|1|1")
         Dim b As New Browser()
         b.Get(Page)
         b.Click("計算66")
@@ -194,18 +184,18 @@ Public Class PricepickingTests
     Public Sub FixedRankingsAndStoredProcedures()
         SeedMarket()
         SeedIn("stockchange", "financesum", "名稱, 代號, 總量, EPS累計, EPS累計上季, 日期", "台積電|2330|5000|20|18|202201", "聯電|2303|3000|30|1|202201", "鴻海|2317|999|40|1|202201", "台塑|1301|2000|50|-1|202201", "台積電|2330|5000|99|99|202104")
-        Seed("View_line10", "名稱, 代號, 成交價", "台積電|2330|10", "台積電|2330|11", "台積電|2330|12", "聯電|2303|50")
-        Seed("View_計算均價站上個數1", "股票名稱, 股票代號", "台積電|2330", "台積電|2330", "聯電|2303", "聯電|2303", "聯電|2303", "鴻海|2317")
-        Seed("winnewdatechange", "股票名稱, 股票代號, 總量, 近4期均價合計, 近4期均量合計", "台積電|2330|5000|3|9", "聯電|2303|3000|8|1", "鴻海|2317|1000|5|5", "台塑|1301|999|100|100")
-        Seed("winnewdatechange1", "股票名稱, 股票代號, 總量, 近5期均價合計, 近6期均價合計, 近7期均價合計, 近8期均價合計, 近5期均量合計, 近6期均量合計, 近7期均量合計, 近8期均量合計",
+        SeedTable("View_line10", "名稱, 代號, 成交價", "台積電|2330|10", "台積電|2330|11", "台積電|2330|12", "聯電|2303|50")
+        SeedTable("View_計算均價站上個數1", "股票名稱, 股票代號", "台積電|2330", "台積電|2330", "聯電|2303", "聯電|2303", "聯電|2303", "鴻海|2317")
+        SeedTable("winnewdatechange", "股票名稱, 股票代號, 總量, 近4期均價合計, 近4期均量合計", "台積電|2330|5000|3|9", "聯電|2303|3000|8|1", "鴻海|2317|1000|5|5", "台塑|1301|999|100|100")
+        SeedTable("winnewdatechange1", "股票名稱, 股票代號, 總量, 近5期均價合計, 近6期均價合計, 近7期均價合計, 近8期均價合計, 近5期均量合計, 近6期均量合計, 近7期均量合計, 近8期均量合計",
              "台積電|2330|5000|1|3|2|1|3|2|1|3", "聯電|2303|3000|2|1|3|3|2|1|2|1", "台塑|1301|2000|3|2|1|2|1|3|3|2", "鴻海|2317|1000|9|9|9|9|9|9|9|9")
-        Seed("obvdatechange", "名稱, 代號, 總量, 近4期obv合計", "台積電|2330|5000|10", "聯電|2303|3000|30", "台塑|1301|50|99")
-        Seed("View_day1winnew", "股票代號, 股票名稱, 三大法人1黃金交叉次數, 外資1黃金交叉次數, 投信1黃金交叉次數", "2330|台積電|3|1|2", "2303|聯電|2|3|1", "2317|鴻海|1|2|3", "1301|台塑|9|9|9")
+        SeedTable("obvdatechange", "名稱, 代號, 總量, 近4期obv合計", "台積電|2330|5000|10", "聯電|2303|3000|30", "台塑|1301|50|99")
+        SeedTable("View_day1winnew", "股票代號, 股票名稱, 三大法人1黃金交叉次數, 外資1黃金交叉次數, 投信1黃金交叉次數", "2330|台積電|3|1|2", "2303|聯電|2|3|1", "2317|鴻海|1|2|3", "1301|台塑|9|9|9")
         For n = 2 To 5
-            Seed("View_day" & n & "winnew", String.Format("股票代號, 三大法人{0}黃金交叉次數, 外資{0}黃金交叉次數, 投信{0}黃金交叉次數", n), "2330|0|0|0", "2303|0|0|0", "2317|0|0|0", "1301|0|0|0")
+            SeedTable("View_day" & n & "winnew", String.Format("股票代號, 三大法人{0}黃金交叉次數, 外資{0}黃金交叉次數, 投信{0}黃金交叉次數", n), "2330|0|0|0", "2303|0|0|0", "2317|0|0|0", "1301|0|0|0")
         Next
-        Seed("macdchartable", "股票代號, 日期, macd", "2330|20220302|1", "2303|20220302|0.2")
-        Seed("rsvjasc", "代號, J值過高", "2330|5", "2303|1")
+        SeedTable("macdchartable", "股票代號, 日期, macd", "2330|20220302|1", "2303|20220302|0.2")
+        SeedTable("rsvjasc", "代號, J值過高", "2330|5", "2303|1")
         Dim b As New Browser()
         b.Get(Page)
         Dim expected = {
@@ -269,10 +259,10 @@ Public Class Pricepicking1And3Tests
     <Fact>
     Public Sub WideThresholdScreensAndVolumeRankings()
         SeedMarket()
-        Seed("winnewdatechange", "股票名稱, 股票代號, 總量, 近4期均價合計, 近4期均量合計", "台積電|2330|5000|3|9", "聯電|2303|3000|8|1", "鴻海|2317|1000|5|5", "台塑|1301|999|100|100")
-        Seed("View_day1winnew", "股票代號, 股票名稱, 三大法人1黃金交叉次數, 外資1黃金交叉次數, 投信1黃金交叉次數", "2330|台積電|3|1|2", "2303|聯電|2|3|1", "2317|鴻海|1|2|3")
+        SeedTable("winnewdatechange", "股票名稱, 股票代號, 總量, 近4期均價合計, 近4期均量合計", "台積電|2330|5000|3|9", "聯電|2303|3000|8|1", "鴻海|2317|1000|5|5", "台塑|1301|999|100|100")
+        SeedTable("View_day1winnew", "股票代號, 股票名稱, 三大法人1黃金交叉次數, 外資1黃金交叉次數, 投信1黃金交叉次數", "2330|台積電|3|1|2", "2303|聯電|2|3|1", "2317|鴻海|1|2|3")
         For n = 2 To 5
-            Seed("View_day" & n & "winnew", String.Format("股票代號, 三大法人{0}黃金交叉次數, 外資{0}黃金交叉次數, 投信{0}黃金交叉次數", n), "2330|0|0|0", "2303|0|0|0", "2317|1|1|1")
+            SeedTable("View_day" & n & "winnew", String.Format("股票代號, 三大法人{0}黃金交叉次數, 外資{0}黃金交叉次數, 投信{0}黃金交叉次數", n), "2330|0|0|0", "2303|0|0|0", "2317|1|1|1")
         Next
         Dim f = Boxes("總量", "100", "daymacd", "0", "daykd", "50", "weekkd", "0", "monthkd", "50", "crossprice", "0", "crossamount", "0", "three", "0", "three投", "0", "three外", "0", "chips1", "0", "chips60", "5")
         Dim b As New Browser()
@@ -313,10 +303,10 @@ Public Class Pricepicking1And3Tests
     <Fact>
     Public Sub InstitutionalFlowChartsOnPricepicking3FollowTheSelectedRow()
         SeedMarket()
-        Seed("View_poem1_stock", "識別碼, 時間戳記", "1|20220301", "2|20220302")
-        Seed("標準差資訊2法人", "代號, 日期, 名稱, 五十日三大法人, 三大法人上限, 三大法人下限, 五十日投信, 投信上限, 投信下限, 五十日外資, 外資上限, 外資下限",
+        SeedTable("View_poem1_stock", "識別碼, 時間戳記", "1|20220301", "2|20220302")
+        SeedTable("標準差資訊2法人", "代號, 日期, 名稱, 五十日三大法人, 三大法人上限, 三大法人下限, 五十日投信, 投信上限, 投信下限, 五十日外資, 外資上限, 外資下限",
              "2330|20220225|台積電|1|2|-2|3|6|-6|5|9|-9", "2330|20220301|台積電|2|4|-4|6|12|-12|10|18|-18", "2330|20220302|台積電|3|6|-6|9|18|-18|15|27|-27", "2317|20220302|鴻海|7|8|-8|9|10|-10|11|12|-12")
-        Seed("threemasternumber", "代號, 日期, 三大法人, 投信, 外資", "2330|20220225|100|30|50", "2330|20220301|200|60|100", "2330|20220302|300|90|150", "2317|20220302|70|80|90")
+        SeedTable("threemasternumber", "代號, 日期, 三大法人, 投信, 外資", "2330|20220225|100|30|50", "2330|20220301|200|60|100", "2330|20220302|300|90|150", "2317|20220302|70|80|90")
         Dim b As New Browser()
         Dim pts = Function(s As String) String.Join(" ", b.ChartPoints(s).Select(Function(p) String.Join("|", p)))
         Dim title = Function() Net.WebUtility.HtmlDecode(Text.RegularExpressions.Regex.Match(b.Html, "charttitle"">([^<]*)<").Groups(1).Value)
@@ -351,10 +341,10 @@ Public Class KdjTests
     Public Sub KdjRangeScreens()
         SeedMarket()
         ' Price, 9-day high 110 / low 10, yesterday's k9 and d9, today's k9: J = 3K − 2D with K = prevK·2/3 + RSV/3, D = prevD·2/3 + k9/3.
-        Seed("day9max", "代號, 名稱, 九日內最高價", "2330|台積電|110", "2303|聯電|110", "2317|鴻海|110", "1301|台塑|110")
-        Seed("day9min", "代號, 九日內最低價", "2330|10", "2303|10", "2317|10", "1301|10")
-        Seed("today前一天kd", "股票代號, k9, d9", "2330|30|30", "2303|15|15", "2317|60|30", "1301|90|90")
-        Seed("todaykd", "股票代號, k9, d9", "2330|30|40", "2303|24|20", "2317|30|50", "1301|105|60")
+        SeedTable("day9max", "代號, 名稱, 九日內最高價", "2330|台積電|110", "2303|聯電|110", "2317|鴻海|110", "1301|台塑|110")
+        SeedTable("day9min", "代號, 九日內最低價", "2330|10", "2303|10", "2317|10", "1301|10")
+        SeedTable("today前一天kd", "股票代號, k9, d9", "2330|30|30", "2303|15|15", "2317|60|30", "1301|90|90")
+        SeedTable("todaykd", "股票代號, k9, d9", "2330|30|40", "2303|24|20", "2317|30|50", "1301|105|60")
         Dim b As New Browser()
         b.Get(Page)
         b.Click("Button141", Boxes("總量", "0", "當日k下限", "0", "當日k上限", "100", "當日d下限", "0", "當日d上限", "100", "當日j下限", "0", "當日j上限", "70"))

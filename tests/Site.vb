@@ -140,6 +140,12 @@ Public Class Browser
         Return If(m.Success, Attr(m.Value, "href"), Nothing)
     End Function
 
+    ''' <summary>The redirect's Location header, decoded: Mono sends it as raw UTF-8, which HttpClient reads as Latin-1 and escapes.</summary>
+    Public Function Location() As String
+        Dim latin1 = Uri.UnescapeDataString(Response.Headers.GetValues("Location").Single())
+        Return System.Text.Encoding.UTF8.GetString(System.Text.Encoding.GetEncoding("ISO-8859-1").GetBytes(latin1))
+    End Function
+
     Public Shared Function Attr(tag As String, name As String) As String
         Dim m = Regex.Match(tag, "\b" & name & "=""([^""]*)""", RegexOptions.IgnoreCase)
         Return If(m.Success, WebUtility.HtmlDecode(m.Groups(1).Value), Nothing)

@@ -25,11 +25,11 @@ Public Class WinnewdatechartTests
         Assert.Equal({"202203", "202201", "20220301"}, {b.Field("month"), b.Field("season"), b.Field("起日")})
         Assert.Equal({"聯電", "台塑", "台積電"}, PricepickingChartTests.Column(b, "GridView2", 1))
         b.Click("Button137")
-        Assert.Equal("http://203.0.113.10:8888/fishnew5/trend.aspx?stockname=台積電", PricepickingChartTests.Location(b))
+        Assert.Equal("http://203.0.113.10:8888/fishnew5/trend.aspx?stockname=台積電", b.Location())
         b.Get(Page)
         b.Click("Button3", New Dictionary(Of String, String) From {{"TextBox1", "聯電"}})
         b.Click("Button137")
-        Assert.Equal("http://203.0.113.10:8888/fishnew5/trend.aspx?stockname=聯電", PricepickingChartTests.Location(b))
+        Assert.Equal("http://203.0.113.10:8888/fishnew5/trend.aspx?stockname=聯電", b.Location())
 
         b.Get(Page)
         b.Click("計算57", New Dictionary(Of String, String) From {{"TextBox1", "台積電"}})
