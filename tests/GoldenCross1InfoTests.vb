@@ -2,6 +2,8 @@ Imports Xunit
 
 ''' <summary>The goldencross1info page: the template the other screener pages share.</summary>
 Public Class GoldenCross1InfoTests
+    Inherits SiteTest
+
     Private Const Page As String = "goldencross1info.aspx"
 
     ''' <summary>Latest month and season, and a stock list of four: 台積電 ranks first, then 聯電, 鴻海, 台塑.</summary>

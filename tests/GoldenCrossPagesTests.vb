@@ -5,6 +5,8 @@ Imports Xunit
 ''' goldencross1info's template (whose shared paths GoldenCross1InfoTests covers) with the screens into GridViewone.
 ''' </summary>
 Public Class GoldenCrossPagesTests
+    Inherits SiteTest
+
 
     ''' <summary>Column i of each data row of the grid.</summary>
     Private Shared Function Column(b As Browser, grid As String, ParamArray i() As Integer) As String()

@@ -1,6 +1,8 @@
 Imports Xunit
 
 Public Class HeroesTests
+    Inherits SiteTest
+
     Private Shared Sub Seed()
         Db.Exec("fromaccessdatabase", "DELETE FROM hero")
         Db.Exec("fromaccessdatabase", "INSERT INTO hero (English_name, 中文名稱, 主要角色) VALUES (@p0, @p1, @p2)", "Axe", "斧王", "先鋒")

@@ -2,6 +2,8 @@ Imports Xunit
 
 ''' <summary>The kdjdate page: date presets, the daily screens copied into the poema150_* tracking tables, and the 23-day pivot.</summary>
 Public Class KdjdateTests
+    Inherits SiteTest
+
     Private Const Page As String = "kdjdate.aspx"
 
     Private Shared Function Day(offset As Integer) As String

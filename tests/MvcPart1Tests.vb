@@ -2,6 +2,8 @@ Imports Xunit
 
 ''' <summary>The MVC controllers View_equitybig400, View_daymerge, financesums, incomesums, winnewdates, winnews, stockinfo01 and stockinfo02.</summary>
 Public Class MvcPart1Tests
+    Inherits SiteTest
+
     ''' <summary>A browser whose session holds the stock, month 202202 and season 202201, set through goldencross1info's Button3.</summary>
     Private Shared Function Choose(name As String) As Browser
         GoldenCross1InfoTests.SeedStockList()

@@ -49,6 +49,8 @@ End Module
 
 ''' <summary>View_merage1–4: stock lists joined to a watch list (Index: incomechar, IndexN: incomecharN).</summary>
 Public Class MerageTests
+    Inherits SiteTest
+
     ''' <summary>Each list keeps the stocks of its own watch list and ranks them by its first key, then its second; merage1/2 match a text 代號 ("0050") to the list's integer 代號 (50).</summary>
     <Fact>
     Public Sub ListsKeepTheirWatchListAndRank()
@@ -81,6 +83,8 @@ End Class
 
 ''' <summary>View_weekequity: weekly holder ratios for the session's stock, all stocks, or a watch list.</summary>
 Public Class WeekequityTests
+    Inherits SiteTest
+
     Private Shared Sub SeedWeeks()
         Db.Seed(Catalog, "View_weekequity", "名稱, 代號, 一週庫存比率, 近二期增幅",
              {"台積電", 2330, 1.0, 2.0}, {"聯電", 2303, 9.0, 8.0}, {"台積電", 2330, 3.0, 1.0}, New Object() {Nothing, Nothing, 0.0, 5.0},
@@ -125,6 +129,8 @@ End Class
 
 ''' <summary>綜合一天/三天/五天/十天/二十天: the chip ratios over one to twenty days.</summary>
 Public Class 綜合Tests
+    Inherits SiteTest
+
     ''' <summary>綜合一天: Index lists the session's stock by 識別碼 (nothing without one), Index1 the first 50 rows of all,
     ''' 自選股0–5 the stocks of incomechar, incomechar1…5 ranked by 主力加法人比率合計.</summary>
     <Fact>
@@ -171,6 +177,8 @@ End Class
 
 ''' <summary>View_均線均量彙總 and View_主力加法人佔股本比彙總: the session's stock's summaries.</summary>
 Public Class 彙總Tests
+    Inherits SiteTest
+
     <Fact>
     Public Sub IndexesShowTheSessionStock()
         Db.Seed(Catalog, "View_均線均量彙總", "股票名稱, 股票代號, 五日乖離", {"聯電", "2303", 2.0}, {"台積電", "2330", 1.5})
@@ -189,6 +197,8 @@ End Class
 
 ''' <summary>The ranking lists: 成交值前150名, 外資/投信排名一天_黃金交叉, 外資排名一天不含ky, 櫃買市場1 and 集中市場1.</summary>
 Public Class RankingTests
+    Inherits SiteTest
+
     <Fact>
     Public Sub ListsShowTheirRows()
         For Each l In {({"View_成交值前150名_黃金交叉等", "名稱"}), ({"View_外資排名一天_黃金交叉", "名稱"}), ({"View_投信排名一天_黃金交叉", "名稱"}), ({"View_外資排名一天不含ky", "name1"})}

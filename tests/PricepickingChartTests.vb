@@ -3,6 +3,8 @@ Imports Xunit
 
 ''' <summary>The pages pricepicking2 and pricepicking4: the same jobs in two classes, each test drives both.</summary>
 Public Class PricepickingChartTests
+    Inherits SiteTest
+
     Private Shared ReadOnly Pages As String() = {"pricepicking2.aspx", "pricepicking4.aspx"}
 
     Public Shared Function Column(b As Browser, grid As String, index As Integer) As String()

@@ -64,6 +64,8 @@ End Module
 
 ''' <summary>The jobs the four pages run through the same code, tested on pricepicking, and pricepicking's own jobs.</summary>
 Public Class PricepickingTests
+    Inherits SiteTest
+
     Private Const Page As String = "pricepicking.aspx"
 
     <Fact>
@@ -256,6 +258,8 @@ End Class
 
 ''' <summary>The queries of pricepicking1 and pricepicking3 that differ from pricepicking's.</summary>
 Public Class Pricepicking1And3Tests
+    Inherits SiteTest
+
     <Fact>
     Public Sub WideThresholdScreensAndVolumeRankings()
         SeedMarket()
@@ -335,6 +339,8 @@ End Class
 
 ''' <summary>kdj's own screens: KDJ ranges computed from the nine-day high and low, the cross-count screens on win, the industry search on winnew.</summary>
 Public Class KdjTests
+    Inherits SiteTest
+
     Private Const Page As String = "kdj.aspx"
 
     <Fact>

@@ -54,6 +54,8 @@ Friend Module Screens
 End Module
 
 Public Class TodayDmiTests
+    Inherits SiteTest
+
     Private Const Page As String = "todaydmi.aspx"
 
     Private Shared Sub SeedDmi()
@@ -99,6 +101,8 @@ Public Class TodayDmiTests
 End Class
 
 Public Class FinancingBillsCountTests
+    Inherits SiteTest
+
     Private Const Page As String = "financingbillscount.aspx"
 
     ''' <summary>Margin-use counts: 聯電 ranks first by 資使用率 crosses, 鴻海 by 券資比 crosses.</summary>
@@ -221,6 +225,8 @@ Public Class FinancingBillsCountTests
 End Class
 
 Public Class AveragePickingTests
+    Inherits SiteTest
+
     <Fact>
     Public Sub GoldenCrossListFeedsSelectionAndWatchList()
         GoldenCross1InfoTests.SeedStockList()
@@ -237,6 +243,8 @@ Public Class AveragePickingTests
 End Class
 
 Public Class DetailsPickingTests
+    Inherits SiteTest
+
     <Fact>
     Public Sub ListIsRankedByRiseAndSelectionFillsTheLinks()
         GoldenCross1InfoTests.SeedStockList()
@@ -250,6 +258,8 @@ Public Class DetailsPickingTests
 End Class
 
 Public Class MainChipsTests
+    Inherits SiteTest
+
     <Fact>
     Public Sub ListIsRankedByOneDayHoldingsAndSelectionFillsTheLinks()
         GoldenCross1InfoTests.SeedStockList()
@@ -263,6 +273,8 @@ Public Class MainChipsTests
 End Class
 
 Public Class WebForm1Tests
+    Inherits SiteTest
+
     <Fact>
     Public Sub EachListFillsTheNameAndTheLinks()
         Screens.SeedStocks()
@@ -281,6 +293,8 @@ Public Class WebForm1Tests
 End Class
 
 Public Class MainMvcTests
+    Inherits SiteTest
+
     <Fact>
     Public Sub PageOpensWithItsForm()
         Dim b As New Browser()

@@ -152,6 +152,13 @@ Public Class Browser
     End Function
 End Class
 
+''' <summary>Each test starts on empty tables, whatever the tests before it left (xunit makes one instance per test).</summary>
+Public MustInherit Class SiteTest
+    Protected Sub New()
+        Db.ClearAll()
+    End Sub
+End Class
+
 ''' <summary>Seeds and reads the stand-in database through SqlClient, as the site does.</summary>
 Public Module Db
     Public Function Connect(catalog As String) As SqlConnection
@@ -159,6 +166,14 @@ Public Module Db
         c.Open()
         Return c
     End Function
+
+    ''' <summary>Empties every table of the catalogs the tests seed.</summary>
+    Public Sub ClearAll()
+        For Each name In {"stockchangedate", "stockprice", "stockchangefour", "poem1_stock11", "stockchange", "favor2", "fromaccessdatabase"}
+            Dim tables = Query(name, "SELECT TABLE_NAME FROM INFORMATION_SCHEMA.TABLES").Rows.Cast(Of DataRow)()
+            Exec(name, String.Join("; ", tables.Select(Function(t) "DELETE FROM [" & CStr(t(0)) & "]")))
+        Next
+    End Sub
 
     ''' <summary>Runs each statement in order; each may use @p0, @p1… from values.</summary>
     Public Sub Exec(catalog As String, sql As String, ParamArray values() As Object)

@@ -1,6 +1,8 @@
 Imports Xunit
 
 Public Class StartTests
+    Inherits SiteTest
+
     <Fact>
     Public Sub LineEquationFromTwoPoints()
         Dim b As New Browser()

@@ -2,6 +2,8 @@ Imports Xunit
 
 ''' <summary>The winnewdatechart page: winnew pick and screens, and the winnewdate charts bound in code.</summary>
 Public Class WinnewdatechartTests
+    Inherits SiteTest
+
     Private Const Page As String = "winnewdatechart.aspx"
 
     ''' <summary>A GridView2 (winnew by golden crosses) of 聯電, 台塑, 台積電, and winnewdate rows: 台積電 k = 1, 2, 3 on 0228, 0301, 0302; 聯電 k = 7, 8 on 0301, 0302.</summary>
