@@ -70,10 +70,10 @@ Public Class KdjdateTests
         Db.Seed("poem1_stock11", "poema150_Investment", "name1, mail1, word1, 時間戳記", {"聯電2303", 50, 1, 20220303}, {"台積電2330", 30, 5, 20220301}, {"鴻海2317", 70, 3, 20220302})
         Dim b = Opened()
         b.Click("計算31", Pick("土洋同買投信"))
-        Assert.Equal({"聯電2303", "台積電2330", "鴻海2317"}, PricepickingChartTests.Column(b, "GridView2", 1))
+        Assert.Equal({"聯電2303", "台積電2330", "鴻海2317"}, b.Column("GridView2", 1))
         b.Click("Button23", New Dictionary(Of String, String) From {{"起", "20220302"}})
         b.Click("計算31")
-        Assert.Equal({"聯電2303"}, PricepickingChartTests.Column(b, "GridView2", 1))
+        Assert.Equal({"聯電2303"}, b.Column("GridView2", 1))
         b.Click("計算30")
         Assert.Empty(Rows("poem1_stock11", "SELECT * FROM poema150_Investment"))
     End Sub
@@ -103,12 +103,12 @@ Public Class KdjdateTests
             {"鴻海", 2317, 1, t(0)}, {"鴻海", 2317, 1, t(-2)}, {"長榮", 2603, 5, t(0)}, {"華碩", 2357, 0, t(-2)})
         Dim b = Opened()
         b.Click("Button18", New Dictionary(Of String, String) From {{"DropDownList2", "黃金交叉"}, {"起", Day(0)}})
-        Assert.Equal({"長榮", "台積電", "聯電", "鴻海", "台塑"}, PricepickingChartTests.Column(b, "GridView7", 1))
+        Assert.Equal({"長榮", "台積電", "聯電", "鴻海", "台塑"}, b.Column("GridView7", 1))
         b.PostEvent("GridView7", "Select$1")
         Assert.Equal("https://www.wantgoo.com/stock/2330", b.Link("HyperLink44"))
         b.Click("Button104")
-        Assert.Equal({"長榮", "聯電"}, PricepickingChartTests.Column(b, "GridView2", 0))
+        Assert.Equal({"長榮", "聯電"}, b.Column("GridView2", 0))
         b.Click("Button120")
-        Assert.Equal({"台塑", "華碩"}, PricepickingChartTests.Column(b, "GridView2", 0))
+        Assert.Equal({"台塑", "華碩"}, b.Column("GridView2", 0))
     End Sub
 End Class

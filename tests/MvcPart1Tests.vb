@@ -13,10 +13,6 @@ Public Class MvcPart1Tests
         Return b
     End Function
 
-    Private Shared Function Column(b As Browser, index As Integer) As String()
-        Return b.Grid("table").Select(Function(r) r(index)).ToArray()
-    End Function
-
     <Fact>
     Public Sub StockListsShowTheChosenStockNewestFirst()
         ' url, catalog, table, name column, date column, value column and its place in the list
@@ -36,8 +32,8 @@ Public Class MvcPart1Tests
         Dim b = Choose("台積電")
         For i = 0 To lists.Length - 1
             b.Get(lists(i)(0))
-            Assert.Equal({3 * (i + 1), 2 * (i + 1), i + 1}.Select(Function(v) CStr(v)).ToArray(), Column(b, CInt(lists(i)(6))))
-            Assert.Equal({"台積電", "台積電", "台積電"}, Column(b, 1))
+            Assert.Equal({3 * (i + 1), 2 * (i + 1), i + 1}.Select(Function(v) CStr(v)).ToArray(), b.Column("table", CInt(lists(i)(6))))
+            Assert.Equal({"台積電", "台積電", "台積電"}, b.Column("table", 1))
         Next
     End Sub
 
@@ -53,7 +49,7 @@ Public Class MvcPart1Tests
         Next
         b = Choose("台積電")
         b.Get("incomesums/Index1")
-        Assert.Equal({"202201", "202202", "202203"}, Column(b, 9))
+        Assert.Equal({"202201", "202202", "202203"}, b.Column("table", 9))
     End Sub
 
     <Fact>
@@ -78,7 +74,7 @@ Public Class MvcPart1Tests
         Dim b As New Browser()
         For Each l In lists
             b.Get("winnews/" & l(0))
-            Assert.Equal(l(3).Split(" "c), Column(b, 1))
+            Assert.Equal(l(3).Split(" "c), b.Column("table", 1))
         Next
     End Sub
 
@@ -93,7 +89,7 @@ Public Class MvcPart1Tests
         For i = 1 To 11
             b.Get(If(i = 11, "stockinfo02/Index", "stockinfo01/info" & i.ToString("00")))
             Dim n = If(i = 11, 2, i)
-            Assert.Equal({"甲" & n, "乙" & n}, Column(b, 1))
+            Assert.Equal({"甲" & n, "乙" & n}, b.Column("table", 1))
         Next
     End Sub
 

@@ -7,10 +7,6 @@ Public Class PricepickingChartTests
 
     Private Shared ReadOnly Pages As String() = {"pricepicking2.aspx", "pricepicking4.aspx"}
 
-    Public Shared Function Column(b As Browser, grid As String, index As Integer) As String()
-        Return b.Grid(grid).Select(Function(r) r(index)).ToArray()
-    End Function
-
     Public Shared Function Points(b As Browser, series As String) As String()
         Return b.ChartPoints(series).Select(Function(p) String.Join("|", p)).ToArray()
     End Function
@@ -46,7 +42,7 @@ Public Class PricepickingChartTests
             Dim b As New Browser()
             b.Get(p)
             Assert.Equal({"202203", "202201", "20220301"}, {b.Field("month"), b.Field("season"), b.Field("起日")})
-            Assert.Equal({"聯電", "鴻海", "台積電"}, Column(b, "GridView2", 1))
+            Assert.Equal({"聯電", "鴻海", "台積電"}, b.Column("GridView2", 1))
         Next
     End Sub
 
@@ -174,7 +170,7 @@ Public Class PricepickingChartTests
                 Next
                 b.Click(s(0), changes)
                 If s(2) = "-" Then Continue For
-                Dim names = Column(b, "GridViewone", 1)
+                Dim names = b.Column("GridViewone", 1)
                 If s(2).StartsWith("*") Then names = names.OrderBy(Function(n) n, StringComparer.Ordinal).ToArray()
                 Assert.True(s(2).TrimStart("*"c) = String.Join(",", names), p & " " & s(0) & ": " & String.Join(",", names) & Regex.Match(b.Html, "<title>[^<]*").Value)
             Next
@@ -198,7 +194,7 @@ Public Class PricepickingChartTests
             saved = Db.Query("stockchangedate", "SELECT 名稱, 代號 FROM incomechar5 ORDER BY 識別碼")
             Assert.Equal({"台積電|2330", "台塑|1301"}, saved.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "|" & r(1)).ToArray())
             b.Click("myselfselect", New Dictionary(Of String, String) From {{"DropDownList3", "incomechar3"}})
-            Assert.Equal({"聯電", "台塑"}, Column(b, "GridViewone", 1))
+            Assert.Equal({"聯電", "台塑"}, b.Column("GridViewone", 1))
         Next
     End Sub
 
@@ -212,7 +208,7 @@ Public Class PricepickingChartTests
             Dim b As New Browser()
             b.Get(p)
             b.Click("Button93", New Dictionary(Of String, String) From {{"TextBox11", "3"}})
-            Assert.Equal({"聯電", "鴻海", "台積電"}, Column(b, "GridView2", 1))
+            Assert.Equal({"聯電", "鴻海", "台積電"}, b.Column("GridView2", 1))
             b.Click("Button87")
             Assert.Equal(10, b.Grid("GridView2").Count)
             b.Click("Button88")
@@ -228,7 +224,7 @@ Public Class PricepickingChartTests
             Dim b As New Browser()
             b.Get(p)
             b.Click("Button138", New Dictionary(Of String, String) From {{"TextBox1", ""}})
-            Assert.Equal({"台積電", "聯電", "鴻海"}, Column(b, "GridViewone", 1))
+            Assert.Equal({"台積電", "聯電", "鴻海"}, b.Column("GridViewone", 1))
             b.Click("Button160", New Dictionary(Of String, String) From {{"topno1", "2"}})
             Assert.StartsWith("巳完成", b.Html)
             Assert.Equal({"1|7", "2|8"}, Points(b, "Series1"))

@@ -19,11 +19,6 @@ Public Module Picking
         Db.Seed(catalog, table, cols, rows.Select(Function(r) r.Split("|"c).Select(Function(v) If(v = "", Nothing, CObj(v)))).ToArray())
     End Sub
 
-    ''' <summary>Cell n of each data row of a grid.</summary>
-    Public Function Col(b As Browser, grid As String, Optional n As Integer = 1) As String()
-        Return b.Grid(grid).Select(Function(r) r(n)).ToArray()
-    End Function
-
     Public Function Sorted(values As IEnumerable(Of String)) As String()
         Return values.OrderBy(Function(v) v, StringComparer.Ordinal).ToArray()
     End Function
@@ -78,7 +73,7 @@ Public Class PricepickingTests
             Assert.True(b.Response.IsSuccessStatusCode, p & ": " & b.Html)
             Assert.Equal("202203", b.Field("month"))
             Assert.Equal("202201", b.Field("season"))
-            Assert.Equal({"聯電", "台積電", "台塑", "鴻海"}, Col(b, "GridView2"))
+            Assert.Equal({"聯電", "台積電", "台塑", "鴻海"}, b.Column("GridView2"))
         Next
         Assert.Equal("20220228", b.Field("起日"))
     End Sub
@@ -93,7 +88,7 @@ Public Class PricepickingTests
         Assert.Equal("https://www.cmoney.tw/finance/technicalanalysis.aspx?s=1301", b.Link("HyperLink41"))
         Assert.Equal("淨利率台塑", b.Text("gross3"))
         b.Click("Button138", Boxes("TextBox1", "台"))
-        Assert.Equal({"台積電", "台塑"}, Col(b, "GridViewone"))
+        Assert.Equal({"台積電", "台塑"}, b.Column("GridViewone"))
         b.PostEvent("GridViewone", "Select$0")
         Assert.Equal("台積電", b.Field("TextBox1"))
         Assert.Equal("https://www.wantgoo.com/stock/2330/technical-chart", b.Link("HyperLink45"))
@@ -121,7 +116,7 @@ Public Class PricepickingTests
             Assert.Equal({"1|200", "2|300"}, points("Series1"))
             Assert.Equal({"1|20", "2|30"}, points("Series2"))
             Assert.Equal({"1|2", "2|3"}, points("Series3"))
-            Assert.Equal({"20220304", "20220311"}, Col(b, "GridView3", 6))
+            Assert.Equal({"20220304", "20220311"}, b.Column("GridView3", 6))
             b.Click("計算60", pick)
             Assert.Equal({"1|200", "2|300"}, points("Series1"))
             Assert.Equal(2, b.Grid("GridView3").Count)
@@ -140,18 +135,18 @@ Public Class PricepickingTests
         Dim b As New Browser()
         b.Get(Page)
         b.Click("Button139", Boxes("TextBox1", "台"))
-        Assert.Equal({"台積電", "台塑"}, Col(b, "GridViewone"))
-        Assert.Equal({"2330", "1301"}, Col(b, "GridViewone", 2))
+        Assert.Equal({"台積電", "台塑"}, b.Column("GridViewone"))
+        Assert.Equal({"2330", "1301"}, b.Column("GridViewone", 2))
         b.Click("Button145", Boxes("TextBox1", "台"))
-        Assert.Equal({"台積電"}, Col(b, "GridViewone"))
+        Assert.Equal({"台積電"}, b.Column("GridViewone"))
         b.Click("Button152", Boxes("TextBox1", "台"))
         Assert.Equal({"台塑|-1|0", "台積電|1|-1"}, Sorted(b.Grid("GridViewone").Select(Function(r) r(1) & "|" & r(5) & "|" & r(7))))
         b.Click("Button140", Boxes("kind", "上"))
-        Assert.Equal({"台積電", "聯電", "台塑", "鴻海"}, Col(b, "GridViewone"))
+        Assert.Equal({"台積電", "聯電", "台塑", "鴻海"}, b.Column("GridViewone"))
         b.Click("Button140", Boxes("kind", "半導體"))
-        Assert.Equal({"台積電", "聯電"}, Col(b, "GridViewone"))
+        Assert.Equal({"台積電", "聯電"}, b.Column("GridViewone"))
         b.Click("Button146", Boxes("kind", "上"))
-        Assert.Equal({"台積電", "聯電", "鴻海"}, Col(b, "GridViewone"))
+        Assert.Equal({"台積電", "聯電", "鴻海"}, b.Column("GridViewone"))
     End Sub
 
     <Fact>
@@ -166,15 +161,15 @@ Public Class PricepickingTests
         b.Click("計算66")
         Assert.Equal({"100", "0", "50", "0", "50"}, {"總量", "daymacd", "daykd", "weekkd", "monthkd"}.Select(Function(f) b.Field(f)).ToArray())
         b.Click("Button141")
-        Assert.Equal({"台積電", "聯電", "鴻海"}, Col(b, "GridViewone"))
+        Assert.Equal({"台積電", "聯電", "鴻海"}, b.Column("GridViewone"))
         b.Click("Button141", Boxes("mysort1", "macd"))
-        Assert.Equal({"鴻海", "台積電", "聯電"}, Col(b, "GridViewone"))
+        Assert.Equal({"鴻海", "台積電", "聯電"}, b.Column("GridViewone"))
         b.Click("Button143", Boxes("mysort1", "均量黃金交叉次數", "crossprice", "4", "crossamount", "2", "three", "0", "three投", "0", "three外", "0"))
-        Assert.Equal({"聯電", "台積電"}, Col(b, "GridViewone"))
+        Assert.Equal({"聯電", "台積電"}, b.Column("GridViewone"))
         b.Click("Button142", Boxes("mysort1", "集中度1日", "crossprice", "0", "crossamount", "0", "chips1", "0", "chips60", "5"))
-        Assert.Equal({"聯電", "台積電"}, Col(b, "GridViewone"))
+        Assert.Equal({"聯電", "台積電"}, b.Column("GridViewone"))
         b.Click("Button142", Boxes("chips60", "7"))
-        Assert.Equal({"台積電"}, Col(b, "GridViewone"))
+        Assert.Equal({"台積電"}, b.Column("GridViewone"))
         ' The same boxes as ranges: macd in [daymacd, daykd], J in [weekkd, monthkd], from the oldest of the latest basicinfo dates.
         For Each c In {("計算62", {"聯電|20220302", "台積電|20220302", "台積電|20220301"}), ("計算65", {"台積電|20220302", "台積電|20220301"}), ("計算64", {"聯電|20220302"})}
             b.Click(c.Item1)
@@ -209,14 +204,14 @@ Public Class PricepickingTests
             ("計算61", "聯電|台積電")}
         For Each c In expected
             b.Click(c.Item1, Boxes("總量", "100"))
-            Assert.Equal(c.Item1 & ":" & c.Item2, c.Item1 & ":" & String.Join("|", Col(b, "GridViewone")))
+            Assert.Equal(c.Item1 & ":" & c.Item2, c.Item1 & ":" & String.Join("|", b.Column("GridViewone")))
         Next
         b.Click("Button150")
         Assert.Equal({"台積電", "2330", "11", "3"}, b.Grid("GridViewone")(1).Skip(1).ToArray())
         b.Click("Button148")
         Assert.Equal({"20220302", "20220301"}, b.Grid("GridViewone").Select(Function(r) r(30)).ToArray())
         b.Click("Button169")
-        Assert.Equal({"台積電", "聯電"}, Col(b, "GridViewone").Take(2).ToArray())
+        Assert.Equal({"台積電", "聯電"}, b.Column("GridViewone").Take(2).ToArray())
         Assert.Equal(4, b.Grid("GridViewone").Count)
     End Sub
 
@@ -234,7 +229,7 @@ Public Class PricepickingTests
         Dim saved = Db.Query("stockchangedate", "SELECT 名稱, 代號 FROM incomechar3 ORDER BY 識別碼").Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "|" & r(1))
         Assert.Equal({"聯電|2303", "台積電|2330", "台積電|2330", "聯電|2303", "台塑|1301"}, saved.ToArray())
         b.Click("myselfselect", Boxes("DropDownList3", "incomechar3"))
-        Assert.Equal({"台積電", "台積電", "聯電", "聯電", "台塑"}, Col(b, "GridViewone"))
+        Assert.Equal({"台積電", "台積電", "聯電", "聯電", "台塑"}, b.Column("GridViewone"))
         b.Click("myselfselect", Boxes("DropDownList3", "incomechar"))
         Assert.Empty(b.Grid("GridViewone"))
     End Sub
@@ -249,7 +244,7 @@ Public Class PricepickingTests
         b.Click("Button93", Boxes("TextBox11", "2", "不顯示", "on"))
         Assert.Equal(3, b.Grid("GridView2").Count)
         b.Click("Button140", Boxes("kind", "上"))
-        Assert.Equal({"台積電", "聯電"}, Col(b, "GridViewone"))
+        Assert.Equal({"台積電", "聯電"}, b.Column("GridViewone"))
         b.Click("Button88")
         b.Click("Button140")
         Assert.Equal(4, b.Grid("GridViewone").Count)
@@ -276,12 +271,12 @@ Public Class Pricepicking1And3Tests
                 f("mysort1") = c.Item2
                 f("crossprice") = c.Item3
                 b.Click(c.Item1, f)
-                Assert.Equal(p & c.Item1 & ":" & c.Item4, p & c.Item1 & ":" & String.Join("|", Col(b, "GridViewone")))
+                Assert.Equal(p & c.Item1 & ":" & c.Item4, p & c.Item1 & ":" & String.Join("|", b.Column("GridViewone")))
             Next
             For Each c In {("Button155", "1000", "聯電|鴻海|台積電"), ("Button155", "3000", "聯電|台積電"), ("Button156", "1000", "台積電|鴻海|聯電"),
                            ("Button157", "0", "台積電|聯電|鴻海"), ("Button158", "0", "聯電|台積電|鴻海"), ("Button159", "0", "台積電|鴻海|聯電")}
                 b.Click(c.Item1, Boxes("總量", c.Item2))
-                Assert.Equal(p & c.Item1 & ":" & c.Item3, p & c.Item1 & ":" & String.Join("|", Col(b, "GridViewone")))
+                Assert.Equal(p & c.Item1 & ":" & c.Item3, p & c.Item1 & ":" & String.Join("|", b.Column("GridViewone")))
             Next
         Next
     End Sub
@@ -300,7 +295,7 @@ Public Class Pricepicking1And3Tests
             Assert.Equal({"台積電|2330", "聯電|2303"}, saved.ToArray())
             If p = "kdj" Then Continue For
             b.Click("myselfselect", Boxes("DropDownList3", "incomechar5"))
-            Assert.Equal({"台積電", "聯電"}, Col(b, "GridViewone"))
+            Assert.Equal({"台積電", "聯電"}, b.Column("GridViewone"))
         Next
     End Sub
 
@@ -319,12 +314,12 @@ Public Class Pricepicking1And3Tests
         b.Click("計算56", Boxes("TextBox1", "台積電"))
         Assert.Equal({"1|200 2|300", "1|2 2|3", "1|4 2|6", "1|-4 2|-6"}, {pts("Series1"), pts("Series2"), pts("Series3"), pts("Series4")})
         Assert.Equal("台積電 (三大法人買賣超張數 標準差1.5倍)", title())
-        Assert.Equal({"200", "300"}, Col(b, "GridView3", 3))
+        Assert.Equal({"200", "300"}, b.Column("GridView3", 3))
         b.Click("計算57")
         Assert.Equal({"1|60 2|90", "1|6 2|9", "1|-12 2|-18"}, {pts("Series1"), pts("Series2"), pts("Series4")})
         Assert.Contains("<caption>Series1 投信</caption>", b.Html)
         Assert.Equal("台積電 投信買賣超張數 標準差1.5倍", title())
-        Assert.Equal({"60", "90"}, Col(b, "GridView3", 3))
+        Assert.Equal({"60", "90"}, b.Column("GridView3", 3))
         b.Click("計算58")
         Assert.Equal({"1|100 2|150", "1|10 2|15", "1|18 2|27"}, {pts("Series1"), pts("Series2"), pts("Series3")})
         Assert.Equal("台積電 外資買賣超張數 標準差1.5倍", title())
@@ -333,7 +328,7 @@ Public Class Pricepicking1And3Tests
         Assert.Equal("1|90", pts("Series1"))
         Assert.Equal("鴻海 外資買賣超張數 標準差1.5倍", title())
         b.Click("Button148")
-        Assert.Equal({"鴻海"}, Col(b, "GridViewone"))
+        Assert.Equal({"鴻海"}, b.Column("GridViewone"))
     End Sub
 End Class
 
@@ -356,10 +351,10 @@ Public Class KdjTests
         b.Click("Button141", Boxes("總量", "0", "當日k下限", "0", "當日k上限", "100", "當日d下限", "0", "當日d上限", "100", "當日j下限", "0", "當日j上限", "70"))
         Assert.Equal({"台積電|40|30|60", "聯電|20|18|24"}, b.Grid("GridViewone").Select(Function(r) r(1) & "|" & r(13) & "|" & r(14) & "|" & r(15)).ToArray())
         b.Click("Button141", Boxes("當日k上限", "25"))
-        Assert.Equal({"聯電"}, Col(b, "GridViewone"))
+        Assert.Equal({"聯電"}, b.Column("GridViewone"))
         For Each c In {("Button153", "聯電"), ("Button154", ""), ("Button155", "台積電"), ("Button156", "鴻海"), ("Button157", "台塑")}
             b.Click(c.Item1)
-            Assert.Equal(c.Item1 & ":" & c.Item2, c.Item1 & ":" & String.Join("|", Col(b, "GridViewone")))
+            Assert.Equal(c.Item1 & ":" & c.Item2, c.Item1 & ":" & String.Join("|", b.Column("GridViewone")))
         Next
         b.Click("Button156", Boxes("總量", "1000"))
         Assert.Empty(b.Grid("GridViewone"))
@@ -375,6 +370,6 @@ Public Class KdjTests
         b.Click("Button142", Boxes("chips1", "0", "chips60", "5"))
         Assert.Equal({"台積電|20220302", "台積電|20220301", "聯電|20220302"}, b.Grid("GridViewone").Select(Function(r) r(1) & "|" & r(30)).ToArray())
         b.Click("Button140", Boxes("kind", "上"))
-        Assert.Equal({"台積電", "台塑", "聯電", "鴻海"}, Col(b, "GridViewone"))
+        Assert.Equal({"台積電", "台塑", "聯電", "鴻海"}, b.Column("GridViewone"))
     End Sub
 End Class

@@ -118,6 +118,11 @@ Public Class Browser
         Return rows
     End Function
 
+    ''' <summary>Cell n of each data row of the grid (or MVC list) with this id or class.</summary>
+    Public Function Column(grid As String, Optional n As Integer = 1) As String()
+        Return Me.Grid(grid).Select(Function(r) r(n)).ToArray()
+    End Function
+
     ''' <summary>The points (X, Y…) that the chart stand-in rendered for this series.</summary>
     Public Function ChartPoints(series As String) As List(Of String())
         Dim points As New List(Of String())

@@ -25,7 +25,7 @@ Public Class WinnewdatechartTests
         Dim b As New Browser()
         b.Get(Page)
         Assert.Equal({"202203", "202201", "20220301"}, {b.Field("month"), b.Field("season"), b.Field("起日")})
-        Assert.Equal({"聯電", "台塑", "台積電"}, PricepickingChartTests.Column(b, "GridView2", 1))
+        Assert.Equal({"聯電", "台塑", "台積電"}, b.Column("GridView2", 1))
         b.Click("Button137")
         Assert.Equal("http://203.0.113.10:8888/fishnew5/trend.aspx?stockname=台積電", b.Location())
         b.Get(Page)
@@ -99,7 +99,7 @@ Public Class WinnewdatechartTests
                 changes(kv.Split("="c)(0)) = kv.Split("="c)(1)
             Next
             b.Click(s(0), changes)
-            Dim names = PricepickingChartTests.Column(b, "GridViewone", 1)
+            Dim names = b.Column("GridViewone", 1)
             If s(2).StartsWith("*") Then names = names.OrderBy(Function(n) n, StringComparer.Ordinal).ToArray()
             Assert.True(s(2).TrimStart("*"c) = String.Join(",", names), s(0) & ": " & String.Join(",", names))
         Next
@@ -119,7 +119,7 @@ Public Class WinnewdatechartTests
         saved = Db.Query("stockchangedate", "SELECT 名稱, 代號 FROM incomechar5 ORDER BY 識別碼")
         Assert.Equal({"鴻海|2317"}, saved.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "|" & r(1)).ToArray())
         b.Click("myselfselect", New Dictionary(Of String, String) From {{"DropDownList3", "incomechar3"}})
-        Assert.Equal({"聯電", "台塑"}, PricepickingChartTests.Column(b, "GridViewone", 1))
+        Assert.Equal({"聯電", "台塑"}, b.Column("GridViewone", 1))
     End Sub
 
     <Fact>
@@ -131,7 +131,7 @@ Public Class WinnewdatechartTests
         Dim b As New Browser()
         b.Get(Page)
         b.Click("Button93", New Dictionary(Of String, String) From {{"TextBox11", "3"}})
-        Assert.Equal({"聯電", "台塑", "台積電"}, PricepickingChartTests.Column(b, "GridView2", 1))
+        Assert.Equal({"聯電", "台塑", "台積電"}, b.Column("GridView2", 1))
         b.Click("Button87")
         Assert.Equal(10, b.Grid("GridView2").Count)
         b.Click("Button88")
@@ -139,6 +139,6 @@ Public Class WinnewdatechartTests
         b.Click("Button93", New Dictionary(Of String, String) From {{"TextBox11", "2"}, {"不顯示", "on"}})
         b.Click("Button138", New Dictionary(Of String, String) From {{"TextBox1", ""}})
         Assert.Equal(12, b.Grid("GridView2").Count)
-        Assert.Equal({"台積電", "聯電"}, PricepickingChartTests.Column(b, "GridViewone", 1))
+        Assert.Equal({"台積電", "聯電"}, b.Column("GridViewone", 1))
     End Sub
 End Class
