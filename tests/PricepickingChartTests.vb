@@ -111,6 +111,8 @@ Public Class PricepickingChartTests
             Assert.Equal({"1|0.2", "2|0.3"}, Points(b, "Series2"))
             Assert.Empty(Points(b, "Series3"))
             Assert.Equal("台積電(kdj中的j值 + macd紅綠棒的值)", Title(b))
+            b.Click("Button138", New Dictionary(Of String, String) From {{"TextBox1", "台"}})
+            Assert.Equal({"台積電"}, b.Column("GridViewone", 1))
         Next
     End Sub
     ''' <summary>台積電 2330, 台塑 1301 (volume 50) and 聯電 2303 in every table the screens join, with counts that order them differently per screen.</summary>
