@@ -134,20 +134,36 @@ Public Class MvcPart1Tests
     End Sub
 
     <Fact>
-    Public Sub AnInvalidCreateOrEditShowsItsFormAgain()
-        GoldenCross1InfoTests.SeedStockList()
+    Public Sub DaymergeCreateAndEditKeepPriceRiseAndClasses()
         Dim b As New Browser()
-        For Each s In {({"financesums", "financesum", "2"}), ({"incomesums", "incomesum", "3"})}
-            b.Get(s(0) & "/Create")
-            b.Submit(New Dictionary(Of String, String) From {{"名稱", "新股"}, {"日期", "x"}})
-            Assert.Equal(200, CInt(b.Response.StatusCode))
-            Assert.Equal("新股", b.Field("名稱"))
+        b.Get("View_daymerge/Create")
+        b.Submit(New Dictionary(Of String, String) From {{"名稱", "新股"}, {"成交價", "12.5"}, {"漲幅", "1.5"}, {"產業分類", "半導體"}, {"交易所分類", "上市"}})
+        Dim saved = Function() Db.Query("stockchangedate", "SELECT 自動編號, 成交價, 漲幅, 產業分類, 交易所分類 FROM View_daymerge").Rows(0).ItemArray.Select(Function(v) CStr(v)).ToArray()
+        Assert.Equal({"12.5", "1.5", "半導體", "上市"}, saved().Skip(1))
+        b.Get("View_daymerge/Edit/" & saved()(0))
+        b.Submit(New Dictionary(Of String, String) From {{"漲幅", "2"}})
+        Assert.Equal({"12.5", "2", "半導體", "上市"}, saved().Skip(1))
+    End Sub
+
+    <Fact>
+    Public Sub AnInvalidCreateOrEditShowsTheSessionsListAndSavesNothing()
+        Dim chosen = Choose("台積電")
+        Db.Exec("stockchangedate", "INSERT INTO financesum (名稱, 代號, 日期) VALUES (N'聯電', N'2303', 202202)")
+        ' controller, table, its list's name and date columns, the list without a name, the list of 台積電 (month 202202, season 202201)
+        Dim sets = {({"financesums", "financesum", "3", "27", "聯電|202202", "台積電|202201 台積電|202104"}),
+                    ({"incomesums", "incomesum", "2", "9", "台積電|202202", "台積電|202202 台積電|202201"})}
+        For Each s In sets
             Dim id = CInt(Db.Query("stockchangedate", "SELECT MIN(自動編號) FROM " & s(1)).Rows(0)(0))
-            b.Get(s(0) & "/Edit/" & id)
-            b.Submit(New Dictionary(Of String, String) From {{"日期", "x"}})
-            Assert.Equal(200, CInt(b.Response.StatusCode))
-            Assert.Equal("台積電", b.Field("名稱"))
-            Assert.Equal(CInt(s(2)), Db.Query("stockchangedate", "SELECT * FROM " & s(1)).Rows.Count)
+            For Each b In {New Browser(), chosen}
+                Dim expected = If(b Is chosen, s(5), s(4)).Split(" "c)
+                b.Get(s(0) & "/Create")
+                b.Submit(New Dictionary(Of String, String) From {{"名稱", "新股"}, {"日期", "x"}})
+                Assert.Equal(expected, b.Grid("table").Select(Function(r) r(CInt(s(2))) & "|" & r(CInt(s(3)))))
+                b.Get(s(0) & "/Edit/" & id)
+                b.Submit(New Dictionary(Of String, String) From {{"名稱", "改股"}, {"日期", "x"}})
+                Assert.Equal(expected, b.Grid("table").Select(Function(r) r(CInt(s(2))) & "|" & r(CInt(s(3)))))
+            Next
+            Assert.Equal(0, Db.Query("stockchangedate", "SELECT * FROM " & s(1) & " WHERE 名稱 <> N'台積電' AND 名稱 <> N'聯電'").Rows.Count)
         Next
     End Sub
 End Class

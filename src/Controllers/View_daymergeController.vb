@@ -56,7 +56,7 @@ Namespace Controllers
 
         <HttpPost()> _
         <ValidateAntiForgeryToken()> _
-        Function Create(<Bind(Include:="自動編號,名稱,代號,總量,投信,外資,自營商,三大法人,集中度1日,集中度5日,集中度10日,集中度20日,集中度60日,資使用率,券使用率,券資比,日期")> ByVal view_daymerge As View_daymerge) As ActionResult
+        Function Create(<Bind(Include:="自動編號,名稱,代號,總量,投信,外資,自營商,三大法人,集中度1日,集中度5日,集中度10日,集中度20日,集中度60日,資使用率,券使用率,券資比,日期,成交價,漲幅,產業分類,交易所分類")> ByVal view_daymerge As View_daymerge) As ActionResult
             ' Only the fields in Bind, including 自動編號, are taken from the form.
             If ModelState.IsValid Then
                 db.View_daymerge.Add(view_daymerge)
@@ -86,7 +86,7 @@ Namespace Controllers
 
         <HttpPost()> _
         <ValidateAntiForgeryToken()> _
-        Function Edit(<Bind(Include:="自動編號,名稱,代號,總量,投信,外資,自營商,三大法人,集中度1日,集中度5日,集中度10日,集中度20日,集中度60日,資使用率,券使用率,券資比,日期")> ByVal view_daymerge As View_daymerge) As ActionResult
+        Function Edit(<Bind(Include:="自動編號,名稱,代號,總量,投信,外資,自營商,三大法人,集中度1日,集中度5日,集中度10日,集中度20日,集中度60日,資使用率,券使用率,券資比,日期,成交價,漲幅,產業分類,交易所分類")> ByVal view_daymerge As View_daymerge) As ActionResult
             If ModelState.IsValid Then
                 ' Every mapped column is written, so the Bind list must cover all of them.
                 db.Entry(view_daymerge).State = EntityState.Modified

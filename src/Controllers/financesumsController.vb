@@ -78,7 +78,25 @@ Public Class financesumsController
             Return RedirectToAction("Index")
         End If
 
-        Return View(financesum)
+        ' Invalid input falls through to the same session-filtered list that Index builds.
+        Dim selstr As String = Session("名稱")
+        Dim x As Integer = Session("月份")
+        Dim z As Integer = Session("季份")
+
+        If Session("名稱") = "" Then
+
+            Return View("Index", From cust In db.financesum
+                        Where cust.日期 = 202202
+                        Select cust)
+
+        Else
+
+            Return View("Index", From cust In db.financesum
+                     Where cust.名稱 = selstr AndAlso cust.日期 <= z
+                     Order By cust.日期 Descending
+                     Select cust)
+
+        End If
     End Function
 
     '<<<<<<<<<<<<<<< Edit(ByVal id As Integer?) 從資料視圖修改會員 >>>>>>>>>>>>>>
@@ -108,7 +126,24 @@ Public Class financesumsController
             Return RedirectToAction("Index")
         End If
 
-        Return View(financesum)
+        Dim selstr As String = Session("名稱")
+        Dim x As Integer = Session("月份")
+        Dim z As Integer = Session("季份")
+
+        If Session("名稱") = "" Then
+
+            Return View("Index", From cust In db.financesum
+                        Where cust.日期 = 202202
+                        Select cust)
+
+        Else
+
+            Return View("Index", From cust In db.financesum
+                     Where cust.名稱 = selstr AndAlso cust.日期 <= z
+                     Order By cust.日期 Descending
+                     Select cust)
+
+        End If
     End Function
 
     '<<<<<<<<<<<<<<< Delete(ByVal id As Integer?) 從資料視圖刪除會員 >>>>>>>>>>>>>>

@@ -69,7 +69,18 @@ Namespace Controllers
                 db.SaveChanges()
                 Return RedirectToAction("Index")
             End If
-            Return View(incomesum)
+            Dim name As String = Session("名稱")
+            Dim month As Integer = Session("月份")
+            Dim Season As Integer = Session("季份")
+            If Session("名稱") = "" Then
+                Return View("Index", From cust In db.incomesum
+                            Where (cust.日期 = "202202")
+                            Select cust)
+            End If
+            Return View("Index", From cust In db.incomesum
+                        Where (cust.名稱 = name) And cust.日期 <= month
+                        Order By cust.日期 Descending
+                        Select cust)
         End Function
 
         '
@@ -91,7 +102,18 @@ Namespace Controllers
                 db.SaveChanges()
                 Return RedirectToAction("Index")
             End If
-            Return View(incomesum)
+            Dim name As String = Session("名稱")
+            Dim month As Integer = Session("月份")
+            Dim Season As Integer = Session("季份")
+            If Session("名稱") = "" Then
+                Return View("Index", From cust In db.incomesum
+                            Where (cust.日期 = "202202")
+                            Select cust)
+            End If
+            Return View("Index", From cust In db.incomesum
+                        Where (cust.名稱 = name) And cust.日期 <= month
+                        Order By cust.日期 Descending
+                        Select cust)
         End Function
 
         '
