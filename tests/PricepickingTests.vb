@@ -129,6 +129,19 @@ Public Class PricepickingTests
     End Sub
 
     <Fact>
+    Public Sub AStartDateTextIsConvertedToTheDateColumnsNumber()
+        SeedMarket()
+        SeedHolders()
+        Dim b As New Browser()
+        b.Get("kdj.aspx")
+        ' SQL Server converts the text 起日 to 資料日期's int: blank is 0, so every date; other text is an error.
+        b.Click("計算56", Boxes("TextBox1", "台積電", "起日", ""))
+        Assert.Equal({"1", "2", "3"}, b.ChartPoints("Series1").Select(Function(p) p(0)))
+        b.Click("計算56", Boxes("TextBox1", "台積電", "起日", "abc"))
+        Assert.Equal(500, CInt(b.Response.StatusCode))
+    End Sub
+
+    <Fact>
     Public Sub NameAndIndustrySearchesFillGridViewone()
         SeedMarket()
         SeedTable("linedaytotol", "股票名稱, 股票代號, 今日成交價, 五日均線, 十日均線", "台積電|2330|600|590|610", "聯電|2303|50|49|48", "台塑|1301|90|95|90")

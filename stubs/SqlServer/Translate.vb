@@ -449,16 +449,24 @@ Public Module Sql
         Next
     End Sub
 
-    ' A text parameter compared with a computed (non-text) expression, e.g. ROUND(...) >= @p: SQL Server
-    ' converts the nvarchar to the expression's number type; SQLite would compare a number with text.
+    ' A text parameter compared with a computed (non-text) expression, e.g. ROUND(...) >= @p, or with a column of a
+    ' number type: SQL Server converts the nvarchar to the number type (a column's: blank to 0, other text an error);
+    ' SQLite would compare a number with text.
     Private Sub NumericComparisons(t As List(Of Tok), ctx As SqlContext)
         Dim used = New HashSet(Of String)(t.Where(Function(x) x.IsName).Select(Function(x) x.Text), StringComparer.OrdinalIgnoreCase)
         Dim d As Double, v As Object = Nothing
         For i = t.Count - 1 To 2 Step -1
-            If t(i).Kind <> TK.Param OrElse Not t(i - 1).Is("=", "<>", "!=", "<", ">", "<=", ">=") OrElse Not t(i - 2).Is(")") Then Continue For
+            If t(i).Kind <> TK.Param OrElse Not t(i - 1).Is("=", "<>", "!=", "<", ">", "<=", ">=") OrElse Not (t(i - 2).Is(")") OrElse t(i - 2).IsName) Then Continue For
             If ctx.Params Is Nothing OrElse Not ctx.Params.TryGetValue(t(i).Text, v) OrElse Not TypeOf v Is String Then Continue For
-            If Not Double.TryParse(CStr(v), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, d) Then Continue For
-            If OperandClass(t, OperandStart(t, i - 2), i - 2, ctx, used) = "T"c Then Continue For
+            Dim cls = OperandClass(t, OperandStart(t, i - 2), i - 2, ctx, used)
+            If t(i - 2).IsName AndAlso cls <> "N"c Then Continue For
+            If Not Double.TryParse(CStr(v), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, d) Then
+                If Not t(i - 2).IsName Then Continue For
+                Dim ty = ctx.Columns.Where(Function(c) used.Contains(c.Key) AndAlso c.Value.ContainsKey(t(i - 2).Text)).Select(Function(c) BaseType(c.Value(t(i - 2).Text))).First()
+                If CStr(v).Trim() <> "" AndAlso ty.Contains("int") Then Throw New SqlError(245, $"Conversion failed when converting the nvarchar value '{v}' to data type {ty}.")
+                If CStr(v).Trim() <> "" Then Throw New SqlError(8114, $"Error converting data type nvarchar to {ty}.")
+            End If
+            If cls = "T"c Then Continue For
             t.InsertRange(i, {New Tok(TK.Word, "CAST"), New Tok(TK.Op, "(")})
             t.InsertRange(i + 3, {New Tok(TK.Word, "AS"), New Tok(TK.Word, "REAL"), New Tok(TK.Op, ")")})
         Next
