@@ -154,14 +154,15 @@ Public Class MvcPart1Tests
                     ({"incomesums", "incomesum", "2", "9", "台積電|202202", "台積電|202202 台積電|202201"})}
         For Each s In sets
             Dim id = CInt(Db.Query("stockchangedate", "SELECT MIN(自動編號) FROM " & s(1)).Rows(0)(0))
+            Dim shown = Function(b As Browser) b.Grid("table").Select(Function(r) r(CInt(s(2))) & "|" & r(CInt(s(3))))
             For Each b In {New Browser(), chosen}
                 Dim expected = If(b Is chosen, s(5), s(4)).Split(" "c)
                 b.Get(s(0) & "/Create")
                 b.Submit(New Dictionary(Of String, String) From {{"名稱", "新股"}, {"日期", "x"}})
-                Assert.Equal(expected, b.Grid("table").Select(Function(r) r(CInt(s(2))) & "|" & r(CInt(s(3)))))
+                Assert.Equal(expected, shown(b))
                 b.Get(s(0) & "/Edit/" & id)
                 b.Submit(New Dictionary(Of String, String) From {{"名稱", "改股"}, {"日期", "x"}})
-                Assert.Equal(expected, b.Grid("table").Select(Function(r) r(CInt(s(2))) & "|" & r(CInt(s(3)))))
+                Assert.Equal(expected, shown(b))
             Next
             Assert.Equal(0, Db.Query("stockchangedate", "SELECT * FROM " & s(1) & " WHERE 名稱 <> N'台積電' AND 名稱 <> N'聯電'").Rows.Count)
         Next

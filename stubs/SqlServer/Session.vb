@@ -446,7 +446,7 @@ Public Class Session
         End If
     End Sub
 
-    Private Shared Function ToParamType(v As Object, tsql As String) As Object
+    Friend Shared Function ToParamType(v As Object, tsql As String) As Object
         If v Is Nothing Then Return Nothing
         Select Case BaseType(tsql)
             Case "int", "bigint", "smallint", "tinyint", "bit"

@@ -456,17 +456,17 @@ Public Module Sql
         Dim used = New HashSet(Of String)(t.Where(Function(x) x.IsName).Select(Function(x) x.Text), StringComparer.OrdinalIgnoreCase)
         Dim d As Double, v As Object = Nothing
         For i = t.Count - 1 To 2 Step -1
-            If t(i).Kind <> TK.Param OrElse Not t(i - 1).Is("=", "<>", "!=", "<", ">", "<=", ">=") OrElse Not (t(i - 2).Is(")") OrElse t(i - 2).IsName) Then Continue For
+            If t(i).Kind <> TK.Param OrElse Not t(i - 1).Is("=", "<>", "!=", "<", ">", "<=", ">=") Then Continue For
             If ctx.Params Is Nothing OrElse Not ctx.Params.TryGetValue(t(i).Text, v) OrElse Not TypeOf v Is String Then Continue For
-            Dim cls = OperandClass(t, OperandStart(t, i - 2), i - 2, ctx, used)
-            If t(i - 2).IsName AndAlso cls <> "N"c Then Continue For
-            If Not Double.TryParse(CStr(v), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, d) Then
-                If Not t(i - 2).IsName Then Continue For
-                Dim ty = ctx.Columns.Where(Function(c) used.Contains(c.Key) AndAlso c.Value.ContainsKey(t(i - 2).Text)).Select(Function(c) BaseType(c.Value(t(i - 2).Text))).First()
-                If CStr(v).Trim() <> "" AndAlso ty.Contains("int") Then Throw New SqlError(245, $"Conversion failed when converting the nvarchar value '{v}' to data type {ty}.")
-                If CStr(v).Trim() <> "" Then Throw New SqlError(8114, $"Error converting data type nvarchar to {ty}.")
+            If t(i - 2).IsName Then
+                Dim types = ColumnTypes(t(i - 2).Text, ctx, used)
+                If types.Count = 0 OrElse Not types.All(Function(x) SqliteType(x) = "INTEGER" OrElse SqliteType(x) = "REAL") Then Continue For
+                ' text that is no number raises SQL Server's conversion error, as for a typed parameter
+                If CStr(v).Trim() <> "" Then Session.ToParamType(v, types.First())
+            ElseIf Not t(i - 2).Is(")") OrElse Not Double.TryParse(CStr(v), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, d) OrElse
+                    OperandClass(t, OperandStart(t, i - 2), i - 2, ctx, used) = "T"c Then
+                Continue For
             End If
-            If cls = "T"c Then Continue For
             t.InsertRange(i, {New Tok(TK.Word, "CAST"), New Tok(TK.Op, "(")})
             t.InsertRange(i + 3, {New Tok(TK.Word, "AS"), New Tok(TK.Word, "REAL"), New Tok(TK.Op, ")")})
         Next
@@ -520,18 +520,22 @@ Public Module Sql
         End If
         If a.Is("(") Then Return "U"c
         If t(e).IsName Then
-            ' a column: its declared type in the tables this statement names
-            Dim types As New HashSet(Of String)
-            For Each tb In ctx.Columns
-                If Not used.Contains(tb.Key) Then Continue For
-                Dim ty As String = Nothing
-                If tb.Value.TryGetValue(t(e).Text, ty) Then types.Add(BaseType(ty))
-            Next
+            Dim types = ColumnTypes(t(e).Text, ctx, used)
             If types.Count = 0 Then Return "U"c
             If types.All(Function(x) x.Contains("char") OrElse x.Contains("text")) Then Return "T"c
             If types.All(Function(x) Not (x.Contains("char") OrElse x.Contains("text"))) Then Return "N"c
         End If
         Return "U"c
+    End Function
+
+    ' A column's declared types (base names) in the tables a statement names.
+    Private Function ColumnTypes(name As String, ctx As SqlContext, used As HashSet(Of String)) As HashSet(Of String)
+        Dim types As New HashSet(Of String)
+        For Each tb In ctx.Columns
+            Dim ty As String = Nothing
+            If used.Contains(tb.Key) AndAlso tb.Value.TryGetValue(name, ty) Then types.Add(BaseType(ty))
+        Next
+        Return types
     End Function
 
     ' ---- schema files (T-SQL DDL) ----
