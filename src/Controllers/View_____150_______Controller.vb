@@ -95,6 +95,9 @@ Namespace Controllers
         <ValidateAntiForgeryToken()>
         Function DeleteConfirmed(ByVal id As Integer) As ActionResult
             Dim view_成交值前150名_黃金交叉等 As View_成交值前150名_黃金交叉等 = db.View_成交值前150名_黃金交叉等.Find(id)
+            If IsNothing(view_成交值前150名_黃金交叉等) Then
+                Return HttpNotFound()
+            End If
             db.View_成交值前150名_黃金交叉等.Remove(view_成交值前150名_黃金交叉等)
             db.SaveChanges()
             Return RedirectToAction("Index")
