@@ -122,6 +122,9 @@ Public Class View_投信排名一天_黃金交叉Controller
         ' Reached as POST /Delete/5 through ActionName, after the GET Delete page has shown the
         ' record.
         Dim view_投信排名一天_黃金交叉 As View_投信排名一天_黃金交叉 = db.View_投信排名一天_黃金交叉.Find(id)
+        If IsNothing(view_投信排名一天_黃金交叉) Then
+            Return HttpNotFound()
+        End If
         db.View_投信排名一天_黃金交叉.Remove(view_投信排名一天_黃金交叉)
         db.SaveChanges()
         Return RedirectToAction("Index")
