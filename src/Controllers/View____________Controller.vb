@@ -100,6 +100,9 @@ Namespace Controllers
         <ValidateAntiForgeryToken()>
         Function DeleteConfirmed(ByVal id As Integer) As ActionResult
             Dim view_主力加法人佔股本比彙總 As View_主力加法人佔股本比彙總 = db.View_主力加法人佔股本比彙總.Find(id)
+            If IsNothing(view_主力加法人佔股本比彙總) Then
+                Return HttpNotFound()
+            End If
             db.View_主力加法人佔股本比彙總.Remove(view_主力加法人佔股本比彙總)
             db.SaveChanges()
             Return RedirectToAction("Index")
