@@ -92,6 +92,9 @@ Namespace Controllers
         <ValidateAntiForgeryToken()>
         Function DeleteConfirmed(ByVal id As Integer) As ActionResult
             Dim view_外資排名一天不含ky As View_外資排名一天不含ky = db.View_外資排名一天不含ky.Find(id)
+            If IsNothing(view_外資排名一天不含ky) Then
+                Return HttpNotFound()
+            End If
             db.View_外資排名一天不含ky.Remove(view_外資排名一天不含ky)
             db.SaveChanges()
             Return RedirectToAction("Index")
