@@ -118,6 +118,9 @@ Namespace Controllers
         Function DeleteConfirmed(ByVal id As Integer) As ActionResult
             ' Reached through the POST form of Delete with a valid anti-forgery token.
             Dim view_daymerge As View_daymerge = db.View_daymerge.Find(id)
+            If IsNothing(view_daymerge) Then
+                Return HttpNotFound()
+            End If
             db.View_daymerge.Remove(view_daymerge)
             db.SaveChanges()
             Return RedirectToAction("Index")
