@@ -153,6 +153,9 @@ Namespace Controllers
             ' Only a posted form with a valid anti-forgery token reaches this. ActionName maps it
             ' to Delete.
             Dim view_equitybig400 As View_equitybig400 = db.View_equitybig400.Find(id)
+            If IsNothing(view_equitybig400) Then
+                Return HttpNotFound()
+            End If
             db.View_equitybig400.Remove(view_equitybig400)
             db.SaveChanges()
             Return RedirectToAction("Index")
