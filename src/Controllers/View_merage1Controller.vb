@@ -158,6 +158,9 @@ Public Class View_merage1Controller
     <ValidateAntiForgeryToken()>
     Function DeleteConfirmed(ByVal id As Integer) As System.Web.Mvc.ActionResult
         Dim view_merage1 As View_merage1 = db.View_merage1.Find(id)
+        If IsNothing(view_merage1) Then
+            Return HttpNotFound()
+        End If
         db.View_merage1.Remove(view_merage1)
         db.SaveChanges()
         Return RedirectToAction("Index")
