@@ -194,6 +194,9 @@ Namespace Controllers
             ' The form posts to Delete/5, and the ActionName attribute routes that POST here,
             ' apart from the GET Delete action.
             Dim view_merage2 As View_merage2 = db.View_merage2.Find(id)
+            If IsNothing(view_merage2) Then
+                Return HttpNotFound()
+            End If
             db.View_merage2.Remove(view_merage2)
             db.SaveChanges()
 
