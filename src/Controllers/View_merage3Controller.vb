@@ -164,6 +164,9 @@ Namespace Controllers
             ' ActionName("Delete") routes this here, so the confirmation form posts to the same
             ' URL as the GET page. Here id is not nullable.
             Dim view_merage3 As View_merage3 = db.View_merage3.Find(id)
+            If IsNothing(view_merage3) Then
+                Return HttpNotFound()
+            End If
             db.View_merage3.Remove(view_merage3)
             db.SaveChanges()
             Return RedirectToAction("Index")
