@@ -163,6 +163,9 @@ Namespace Controllers
             ' Shares the Delete URL through ActionName, and here the id is required rather than
             ' nullable.
             Dim view_merage4 As View_merage4 = db.View_merage4.Find(id)
+            If IsNothing(view_merage4) Then
+                Return HttpNotFound()
+            End If
             db.View_merage4.Remove(view_merage4)
             db.SaveChanges()
             Return RedirectToAction("Index")
