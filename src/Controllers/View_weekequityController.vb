@@ -287,6 +287,9 @@ Public Class View_weekequityController
     <ValidateAntiForgeryToken()>
     Function DeleteConfirmed(ByVal id As Integer) As ActionResult
         Dim view_weekequity As View_weekequity = db.View_weekequity.Find(id)
+        If IsNothing(view_weekequity) Then
+            Return HttpNotFound()
+        End If
         db.View_weekequity.Remove(view_weekequity)
         db.SaveChanges()
         Return RedirectToAction("Index")
