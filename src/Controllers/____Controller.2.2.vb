@@ -128,6 +128,9 @@ Public Class 綜合十天Controller
     <ValidateAntiForgeryToken()>
     Function DeleteConfirmed(ByVal id As Integer) As ActionResult
         Dim 綜合十天 As 綜合十天 = db.綜合十天.Find(id)
+        If IsNothing(綜合十天) Then
+            Return HttpNotFound()
+        End If
         db.綜合十天.Remove(綜合十天)
         db.SaveChanges()
         Return RedirectToAction("Index")
