@@ -154,6 +154,9 @@ Public Class 綜合三天Controller
         ' Reached by POST at the Delete URL through ActionName. The GET Delete only shows the
         ' confirmation page.
         Dim 綜合三天 As 綜合三天 = db.綜合三天.Find(id)
+        If IsNothing(綜合三天) Then
+            Return HttpNotFound()
+        End If
         db.綜合三天.Remove(綜合三天)
         db.SaveChanges()
         Return RedirectToAction("Index")
