@@ -128,6 +128,9 @@ Public Class 綜合五天Controller
     <ValidateAntiForgeryToken()>
     Function DeleteConfirmed(ByVal id As Integer) As ActionResult
         Dim 綜合五天 As 綜合五天 = db.綜合五天.Find(id)
+        If IsNothing(綜合五天) Then
+            Return HttpNotFound()
+        End If
         db.綜合五天.Remove(綜合五天)
         db.SaveChanges()
         Return RedirectToAction("Index")
