@@ -270,6 +270,9 @@ Namespace Controllers
         <ValidateAntiForgeryToken()> _
         Function DeleteConfirmed(ByVal id As Integer) As ActionResult
             Dim 綜合一天 As 綜合一天 = db.綜合一天.Find(id)
+            If IsNothing(綜合一天) Then
+                Return HttpNotFound()
+            End If
             db.綜合一天.Remove(綜合一天)
             db.SaveChanges()
             Return RedirectToAction("Index")
