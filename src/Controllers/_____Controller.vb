@@ -168,6 +168,9 @@ Public Class 綜合二十天Controller
         ' ActionName maps this to POST Delete, which keeps its signature apart from the GET
         ' Delete.
         Dim 綜合二十天 As 綜合二十天 = db.綜合二十天.Find(id)
+        If IsNothing(綜合二十天) Then
+            Return HttpNotFound()
+        End If
         db.綜合二十天.Remove(綜合二十天)
         db.SaveChanges()
         Return RedirectToAction("Index")
