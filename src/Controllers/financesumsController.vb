@@ -165,6 +165,9 @@ Public Class financesumsController
     Function DeleteConfirmed(ByVal id As Integer) As ActionResult
 
         Dim financesum As financesum = db.financesum.Find(id)
+        If IsNothing(financesum) Then
+            Return HttpNotFound()
+        End If
         db.financesum.Remove(financesum)
         db.SaveChanges()
 
