@@ -110,6 +110,9 @@ Namespace Controllers
         <ValidateAntiForgeryToken()> _
         Function DeleteConfirmed(ByVal id As Integer) As ActionResult
             Dim stockinfo02 As stockinfo02 = db.stockinfo02.Find(id)
+            If IsNothing(stockinfo02) Then
+                Return HttpNotFound()
+            End If
             db.stockinfo02.Remove(stockinfo02)
             db.SaveChanges()
             Return RedirectToAction("Index")
