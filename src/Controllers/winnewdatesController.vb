@@ -125,6 +125,9 @@ Public Class winnewdatesController
     Function DeleteConfirmed(ByVal id As Integer) As ActionResult
         ' The POST half of Delete, sharing the /Delete/5 URL through ActionName.
         Dim winnewdate As winnewdate = db.winnewdate.Find(id)
+        If IsNothing(winnewdate) Then
+            Return HttpNotFound()
+        End If
         db.winnewdate.Remove(winnewdate)
         db.SaveChanges()
         Return RedirectToAction("Index")
