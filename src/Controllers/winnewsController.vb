@@ -185,6 +185,10 @@ Public Class winnewsController
     Function DeleteConfirmed(ByVal id As Integer) As ActionResult
         Dim winnew As winnew = db.winnew.Find(id)
 
+        If IsNothing(winnew) Then
+            Return HttpNotFound()
+        End If
+
         db.winnew.Remove(winnew)
         db.SaveChanges()
 
