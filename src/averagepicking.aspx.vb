@@ -70,9 +70,9 @@ Public Class averagepicking
 
     Protected Sub Button126_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button126.Click
         Dim i As Integer
-        ' The bounds are inclusive, so entering 3 copies rows 0 through 3, which is four stocks.
+        ' The upper bound is one less than the count, so entering 3 copies rows 0 through 2, which is three stocks.
         ' Text that is not a whole number throws, as does an index past the grid's current rows.
-        For i = 0 To topno1.Text
+        For i = 0 To CInt(topno1.Text) - 1
             Dim stockname As String = ""
             Dim stockno As String = ""
             Dim userSQLmt02 As String = ""

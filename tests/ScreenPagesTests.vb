@@ -236,7 +236,7 @@ Public Class AveragePickingTests
         Assert.Equal("202203", b.Field("month"))
         Assert.Equal({"台積電", "聯電", "鴻海", "台塑"}, Names(b, "GridView4"))
         Screens.SelectRow(b, "GridView4", 3, "台塑", "1301")
-        b.Click("Button126", New Dictionary(Of String, String) From {{"topno1", "2"}, {"DropDownList2", "4"}})
+        b.Click("Button126", New Dictionary(Of String, String) From {{"topno1", "3"}, {"DropDownList2", "4"}})
         Assert.Contains("整批建檔完成,資料巳寫入自選股4", b.Html)
         Assert.Equal({"台積電|2330", "聯電|2303", "鴻海|2317"}, Saved("incomechar4"))
     End Sub
