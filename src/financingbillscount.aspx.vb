@@ -111,10 +111,10 @@ Public Class financingbillscount
         ' topno1 is converted to Integer implicitly; text that is not a whole number throws
         ' InvalidCastException before any insert.
         topnumber = topno1.Text
-        ' The bound is inclusive, so topno1 = 5 inserts rows 0 to 5, six stocks. GridView2.Rows
+        ' The bound stops one short, so topno1 = 5 inserts rows 0 to 4, five stocks. GridView2.Rows
         ' holds only the rows of the current page, so an index at or past that count throws
         ' ArgumentOutOfRangeException after the earlier rows are already inserted.
-        For i = 0 To topnumber
+        For i = 0 To topnumber - 1
 
             stockname = GridView2.Rows(i).Cells(1).Text
             stockno = GridView2.Rows(i).Cells(2).Text
@@ -315,7 +315,7 @@ WHERE          (dbo.View_chart20.資料日期 >= 20220301) AND (dbo.View_chart20
         Dim mystring20 As String
 
         mystring20 = "SELECT          dbo.View_chart20.自動編號, dbo.View_chart20.名稱, dbo.View_chart20.證券代號, 
-                            dbo.View_chart20.占集保庫存數總比例 AS [20張以上占集保庫存數總比例], 
+                            dbo.View_chart20.占集保庫存數總比例 AS [20張以下占集保庫存數總比例], 
                             dbo.View_chart400.占集保庫存數總比例 AS [400張以上占集保庫存數總比例], 
                             dbo.View_chart1000.占集保庫存數總比例 AS [1000張以上占集保庫存數總比例], dbo.View_chart20.資料日期, ROW_NUMBER() OVER (ORDER BY dbo.View_chart20.自動編號) AS X軸
 FROM              dbo.View_chart20 INNER JOIN
@@ -395,7 +395,7 @@ WHERE          (dbo.View_chart20.資料日期 >= @startdate) AND (dbo.View_chart
         Dim mystring20 As String
 
         mystring20 = "SELECT          dbo.View_chart20.自動編號, dbo.View_chart20.名稱, dbo.View_chart20.證券代號, 
-                            dbo.View_chart20.占集保庫存數總比例 AS [20張以上占集保庫存數總比例], 
+                            dbo.View_chart20.占集保庫存數總比例 AS [20張以下占集保庫存數總比例], 
                             dbo.View_chart400.占集保庫存數總比例 AS [400張以上占集保庫存數總比例], 
                             dbo.View_chart1000.占集保庫存數總比例 AS [1000張以上占集保庫存數總比例], dbo.View_chart20.資料日期, ROW_NUMBER() OVER (ORDER BY dbo.View_chart20.自動編號) AS X軸
 FROM              dbo.View_chart20 INNER JOIN

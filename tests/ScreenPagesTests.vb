@@ -124,7 +124,7 @@ Public Class FinancingBillsCountTests
         Assert.Equal("202201", b.Field("season"))
         Assert.Equal({"聯電", "台積電", "鴻海", "台塑"}, Names(b, "GridView2"))
         Screens.SelectRow(b, "GridView2", 1, "台積電", "2330")
-        b.Click("Button126", New Dictionary(Of String, String) From {{"topno1", "2"}, {"DropDownList2", "2"}})
+        b.Click("Button126", New Dictionary(Of String, String) From {{"topno1", "3"}, {"DropDownList2", "2"}})
         Assert.Contains("漲幅加入自選股的整批建檔完成,資料巳寫入自選股2", b.Html)
         Assert.Equal({"聯電|2303", "台積電|2330", "鴻海|2317"}, Saved("incomechar2"))
         b.Click("Button93", New Dictionary(Of String, String) From {{"TextBox11", "3"}})
