@@ -94,11 +94,11 @@ Public Class goldencrosspicking
         ' Non-numeric text in topno1 throws here, before any row is inserted.
         topCount = CStr(topno1.Text)
         Dim iii As Integer = 0
-        ' The bound is inclusive, so topno1 = 10 inserts rows 0 to 10, which is 11 stocks. Rows
+        ' The bound is exclusive, so topno1 = 10 inserts rows 0 to 9, which is 10 stocks. Rows
         ' holds only the rows on the current page. Once iii passes the last row on that page,
         ' Rows(iii) throws, so the page size set by Button87, Button88 or Button93 caps how many
         ' rows can be added.
-        Do While iii <= (topCount)
+        Do While iii < (topCount)
             Dim incomename As String = GridView2.Rows(iii).Cells(1).Text
             Dim incomeno As String = GridView2.Rows(iii).Cells(2).Text
             Dim jj As String = ""
@@ -281,7 +281,7 @@ WHERE          (dbo.View_chart20.資料日期 >= 20220301) AND (dbo.View_chart20
         Dim connection As New SqlConnection(connectionStr)
         Dim Sqlstring As String
         Sqlstring = "SELECT          dbo.View_chart20.自動編號, dbo.View_chart20.名稱, dbo.View_chart20.證券代號, 
-                            dbo.View_chart20.占集保庫存數總比例 AS [20張以上占集保庫存數總比例], 
+                            dbo.View_chart20.占集保庫存數總比例 AS [20張以下占集保庫存數總比例], 
                             dbo.View_chart400.占集保庫存數總比例 AS [400張以上占集保庫存數總比例], 
                             dbo.View_chart1000.占集保庫存數總比例 AS [1000張以上占集保庫存數總比例], dbo.View_chart20.資料日期, ROW_NUMBER() OVER (ORDER BY dbo.View_chart20.自動編號) AS X軸
 FROM              dbo.View_chart20 INNER JOIN
