@@ -14,7 +14,7 @@ Partial Public Class kdjdate
         datem1 = Now.Month
         ' This is the previous month number. It is used only when going back two days crosses into
         ' the prior month.
-        datem1_1 = Now.Month - 1
+        datem1_1 = If(Now.Month = 1, 12, Now.Month - 1)
         dated1 = Now.Day
         ' Day minus two is "0" on the 2nd and "-1" on the 1st. Those two values mark a step back
         ' into the previous month; every other day is used directly.
@@ -45,7 +45,7 @@ Partial Public Class kdjdate
         '--------------------------------------------------------------------------------
         Select Case datem1_2
             ' "00" means today is the 2nd, so the day becomes the previous month's last day from a
-            ' fixed table where February has 28 days.
+            ' table where February takes its length in the current year.
             Case "00"
                 Select Case datem1_1
                     ' The string is compared with 10 as a number. Months 10 to 12 already have two
@@ -88,6 +88,7 @@ Partial Public Class kdjdate
                             Case 12
                                 datem1_2 = 31
                                 datem1 = datem1_1
+                                datey1 = Now.Year - 1
                         End Select
                     ' Months below 10 get a leading zero so the month part stays two digits wide.
                     Case Else
@@ -96,7 +97,7 @@ Partial Public Class kdjdate
                                 datem1_2 = 31
                                 datem1 = "0" & datem1_1
                             Case 2
-                                datem1_2 = 28
+                                datem1_2 = Date.DaysInMonth(Now.Year, 2)
                                 datem1 = "0" & datem1_1
                             Case 3
                                 datem1_2 = 31
@@ -134,7 +135,7 @@ Partial Public Class kdjdate
             Case "-1"
                 ' "-1" means today is the 1st, so the day becomes one less than the previous
                 ' month's length from this table. For example, previous month 4 gives 29 and
-                ' previous month 2 gives 27.
+                ' previous month 2 gives 27, or 28 in a leap year.
                 Select Case datem1_1
                     Case >= 10
                         Select Case datem1_1
@@ -174,6 +175,7 @@ Partial Public Class kdjdate
                             Case 12
                                 datem1_2 = 30
                                 datem1 = datem1_1
+                                datey1 = Now.Year - 1
                         End Select
                     Case Else
                         Select Case datem1_1
@@ -181,7 +183,7 @@ Partial Public Class kdjdate
                                 datem1_2 = 30
                                 datem1 = "0" & datem1_1
                             Case 2
-                                datem1_2 = 27
+                                datem1_2 = Date.DaysInMonth(Now.Year, 2) - 1
                                 datem1 = "0" & datem1_1
                             Case 3
                                 datem1_2 = 30
