@@ -28,7 +28,12 @@ Partial Public Class kdjdate
         sqlstr = "delete from leftchips"
 
         objcom = New SqlCommand(sqlstr, conn)
-        objcom.ExecuteReader()
+        Try
+            objcom.ExecuteNonQuery()
+        Finally
+            objcom.Dispose()
+            conn.Close()
+        End Try
     End Sub
 
     Protected Sub Button19_Click(sender As Object, e As EventArgs) Handles Button19.Click
