@@ -16,13 +16,13 @@ Partial Public Class kdjdate
             Case "十日融資減少張數"
                 Dim sqlA As String = ""
                 sqlA =
-                      "delete from [kdjdate25]"
+                      "delete from poema150_bills"
                 Dim sds As New SqlDataSource
                 ' Integrated Security means the command runs as the identity of the worker
                 ' process. That account needs delete rights on each table named in this method. If
                 ' the connection or the command fails, the exception leaves the handler before the
                 ' closing message is written.
-                sds.ConnectionString = "Data Source=dbhost.example;Initial Catalog=stockchangedate;Integrated Security=True;Connect Timeout=15;Encrypt=False;TrustServerCertificate=True;ApplicationIntent=ReadWrite;MultiSubnetFailover=False"
+                sds.ConnectionString = "Data Source=dbhost.example;Initial Catalog=poem1_stock11;Integrated Security=True;Connect Timeout=15;Encrypt=False;TrustServerCertificate=True;ApplicationIntent=ReadWrite;MultiSubnetFailover=False"
                 sds.DeleteCommand = sqlA
                 ' The statement has no WHERE clause, so every row in the table is removed, and
                 ' nothing here asks for confirmation. The affected-row count that Delete returns
@@ -94,6 +94,7 @@ Partial Public Class kdjdate
                 sds.Delete()
             Case Else
                 Response.Write("請重新選取其他選項")
+                Exit Sub
         End Select
         Response.Write("SQL:" & DropDownList2.Text & " 的資料巳清除")
     End Sub
@@ -225,6 +226,7 @@ Partial Public Class kdjdate
                 sds.Dispose()
             Case Else
                 Response.Write("請重新選取其他選項")
+                Exit Sub
         End Select
         Response.Write("SQL:" & DropDownList2.Text & " 查詢成功")
     End Sub
