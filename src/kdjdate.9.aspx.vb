@@ -140,8 +140,9 @@ Partial Public Class kdjdate
     Protected Sub Button103_Click(sender As Object, e As EventArgs) Handles Button103.Click
         ' The text is converted to Integer implicitly, so non-numeric input throws before anything
         ' is written. A count of 0 gives ub = -1: the loop is skipped, but the completion message
-        ' is still written. A count larger than GridView7's row count throws partway through.
+        ' is still written. A count larger than GridView7's row count stops at its last row.
         Dim ub As Integer = topvalue2.Text - 1
+        ub = Math.Min(ub, GridView7.Rows.Count - 1)
         For i As Integer = 0 To ub
             ' Each cell is expected to end in a 4-character code. For example, "ABC1234" splits
             ' into name "ABC" and code "1234". Text shorter than 4 characters makes Left throw.
