@@ -188,10 +188,10 @@ ORDER BY   dbo.avggold.均價黃金交叉次數 desc, dbo.avggold.均量黃金�
 
             ' Cells are read by position, so indexes 1 and 2 must match where the grid renders
             ' name and code. Changing the grid columns or the SELECT order shifts them. Cell text
-            ' is the rendered, HTML-encoded value, and an empty cell reads as "&nbsp;", which is
-            ' inserted as is.
-            namez = row.Cells(1).Text
-            codez = row.Cells(2).Text
+            ' is the rendered, HTML-encoded value, so it is decoded before the insert, and an empty
+            ' cell, which reads as "&nbsp;", is stored as an empty string.
+            namez = CellValue(row.Cells(1))
+            codez = CellValue(row.Cells(2))
             Dim sqlstr1 As String = ""
             ' Values "0" to "29" select incomechar and incomechar1 through incomechar29. Any other
             ' value leaves sqlstr1 empty, so only the VALUES clause reaches the server and Insert
