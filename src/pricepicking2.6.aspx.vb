@@ -104,7 +104,7 @@ order by X軸 asc"
             chart1.Series("Series3").IsValueShownAsLabel = False
             chart1.Series("Series4").IsValueShownAsLabel = False
         End If
-        chart1.Titles("Title1").Text = GridView3.Rows(1).Cells(0).Text & "(OBV量能潮與成交價 成交量 34日均線)"
+        If GridView3.Rows.Count > 0 Then chart1.Titles("Title1").Text = GridView3.Rows(0).Cells(0).Text & "(OBV量能潮與成交價 成交量 34日均線)"
         Me.MaintainScrollPositionOnPostBack = "false"
         movetextbox.Focus()
     End Sub
@@ -141,9 +141,9 @@ order by X軸 asc"
         Dim mycommand As String = "SELECT          obvdatechange.名稱, obvdatechange.代號, obvdatechange.成交價, obvdatechange.漲幅, obvdatechange.總量, 
                             obvday34avg.day34avg AS OBV34日均線, 
                             ROUND((obvdatechange.近1期obv + obvdatechange.近2期obv + obvdatechange.近3期obv + obvdatechange.近4期obv
-                             + obvdatechange.近5期obv) / 4, 0) AS 近五期增量平均, 
+                             + obvdatechange.近5期obv) / 5, 0) AS 近五期增量平均, 
                              (ROUND((obvdatechange.近1期obv + obvdatechange.近2期obv + obvdatechange.近3期obv + obvdatechange.近4期obv
-                             + obvdatechange.近5期obv) / 4, 0) - obvday34avg.day34avg)  AS [5日增量平均-34日均], 
+                             + obvdatechange.近5期obv) / 5, 0) - obvday34avg.day34avg)  AS [5日增量平均-34日均], 
                             ROUND((obvdatechange.近1期obv - obvday34avg.day34avg) / obvday34avg.day34avg * 100, 2) 
                             AS [本期增量與34日均線乖離率%], obvdatechange.產業分類, obvdatechange.交易所分類, obvdatechange.股本億, 
                             obvdatechange.日期, obvdatechange.近1期obv as 近1期obv增量, obvdatechange.近2期obv, obvdatechange.近3期obv, 
@@ -206,7 +206,7 @@ order by X軸 asc"
             chart1.Series("Series3").IsValueShownAsLabel = False
             chart1.Series("Series4").IsValueShownAsLabel = False
         End If
-        chart1.Titles("Title1").Text = GridView3.Rows(1).Cells(1).Text & "(OBV量能潮多空淨額法_收盤價 與成交價 成交量)"
+        If GridView3.Rows.Count > 0 Then chart1.Titles("Title1").Text = GridView3.Rows(0).Cells(1).Text & "(OBV量能潮多空淨額法_收盤價 與成交價 成交量)"
         Me.MaintainScrollPositionOnPostBack = "false"
         movetextbox.Focus()
     End Sub
