@@ -121,10 +121,10 @@ Public Class pricepicking3
         Dim stockname As String '這兩個是用來取值的
         Dim stockno As String
         Dim sqlc As String = ""
-        ' The loop bound is inclusive: topno1 = 10 writes rows 0 to 10, which is 11 stocks. Rows
-        ' holds only the current page of GridView2, so a number at or above that page's row count
+        ' The loop writes topno1 rows: topno1 = 10 writes rows 0 to 9, which is 10 stocks. Rows
+        ' holds only the current page of GridView2, so a number above that page's row count
         ' throws partway through. CInt throws on text that is not a number.
-        For gg As Integer = 0 To CInt(topno1.Text)
+        For gg As Integer = 0 To CInt(topno1.Text) - 1
             stockname = GridView2.Rows(gg).Cells(1).Text '第一個欄位
             stockno = GridView2.Rows(gg).Cells(2).Text '第二欄字
             sqlc = ""
@@ -324,7 +324,7 @@ Public Class pricepicking3
         Dim conn As New SqlConnection(sql_connstr_name)
         Dim strSql As String = "SELECT " &
                          "          dbo.View_chart20.自動編號, dbo.View_chart20.名稱, dbo.View_chart20.證券代號, " &
-                         "                            dbo.View_chart20.占集保庫存數總比例 AS [20張以上占集保庫存數總比例], " &
+                         "                            dbo.View_chart20.占集保庫存數總比例 AS [20張以下占集保庫存數總比例], " &
                          "                            dbo.View_chart400.占集保庫存數總比例 AS [400張以上占集保庫存數總比例], " &
                          "                            dbo.View_chart1000.占集保庫存數總比例 AS [1000張以上占集保庫存數總比例], dbo.View_chart20.資料日期, ROW_NUMBER() OVER (ORDER BY dbo.View_chart20.自動編號) AS X軸" & vbCrLf &
                          "FROM              dbo.View_chart20 INNER JOIN" & vbCrLf &
