@@ -131,9 +131,9 @@ ORDER BY 均價黃金交叉次數 desc, 均量黃金交叉次數 desc, 站均 de
         Dim strCn As String = "Data Source=dbserver.example;Initial Catalog=stockchangedate;Integrated Security=True"
         Dim myConn As New SqlConnection(strCn)
         ' The query uses SELECT DISTINCT, so SQL Server accepts an ORDER BY column only if it is
-        ' in the select list, and each sort list's values must name selected columns. Choosing the
-        ' same column in two of the three lists makes SQL Server reject the duplicate ORDER BY
-        ' column, and Fill throws. A NULL never passes a > comparison, so stocks without a
+        ' in the select list, and each sort list's values must name selected columns. A column
+        ' chosen in more than one list is sorted on only once, since SQL Server rejects a
+        ' duplicate ORDER BY column. A NULL never passes a > comparison, so stocks without a
         ' day1macd or day1kd row are dropped even though those tables are outer-joined.
         Dim strSelect As String = "SELECT DISTINCT 
                             TOP (100) PERCENT dbo.View_basicinfo.名稱 AS 股票名稱, dbo.View_basicinfo.代號 AS 股票代號, 
@@ -179,7 +179,7 @@ FROM              dbo.avggold INNER JOIN
                             dbo.trend ON dbo.avggold.股票代號 = dbo.trend.代號
 WHERE (dbo.View_basicinfo.[總量] >=  @total) and (dbo.day1macd.macd > @daymacd) AND (dbo.day1kd.k9  > @daykd) AND (dbo.day1kd.週k9  > @weekkd) AND 
                            (dbo.day1kd.月k9  > @monthkd)
-ORDER BY " & SortColumn(mysort1) & " desc, " & SortColumn(mysort2) & " desc, " & SortColumn(mysort3) & " desc"
+ORDER BY " & DescendingOnce(SortColumn(mysort1), SortColumn(mysort2), SortColumn(mysort3))
 
 
         Dim mydata As New SqlDataAdapter(strSelect, myConn)
