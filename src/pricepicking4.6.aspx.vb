@@ -248,10 +248,10 @@ order by X軸 asc"
                 chart1.Series("Series4").IsValueShownAsLabel = False
             End If
 
-            ' Rows(1) is the second row, so the title needs at least two rows from 表格資料2 for the
-            ' chosen stock and start date; with fewer, the indexer throws. Cells(1) is 名稱 in that
+            ' Rows(0) is the first row, so the title needs at least one row from 表格資料2 for the
+            ' chosen stock and start date; with none, the indexer throws. Cells(1) is 名稱 in that
             ' query's column order.
-            chart1.Titles("Title1").Text = GridView3.Rows(1).Cells(1).Text & "(成交價 標準差1.5倍)"
+            chart1.Titles("Title1").Text = GridView3.Rows(0).Cells(1).Text & "(成交價 標準差1.5倍)"
 
             System.Threading.Thread.Sleep(2000)
             '必須要把MaintainScrollPositionOnPostBack設成"false" 不然會抓不到 _top"
@@ -376,7 +376,7 @@ order by X軸 asc"
 
         chart1.Series("Series4").LegendText = "三十四日均線"
 
-        ' Must run before the title line, which reads GridView3.Rows(1) from the grid filled here,
+        ' Must run before the title line, which reads GridView3.Rows(0) from the grid filled here,
         ' and it uses the same TextBox1 and 起日 values as SqlDataSource1.
         obv表格資料()
         If 不顯示.Checked = True Then
@@ -393,9 +393,9 @@ order by X軸 asc"
             chart1.Series("Series4").IsValueShownAsLabel = False
         End If
 
-        ' Needs at least two rows in GridView3. Cells(0) is 名稱 here because obvdate.名稱 comes first
+        ' Needs at least one row in GridView3. Cells(0) is 名稱 here because obvdate.名稱 comes first
         ' in this query, unlike Cells(1) in Button160.
-        chart1.Titles("Title1").Text = GridView3.Rows(1).Cells(0).Text & "(OBV量能潮與成交價 成交量 34日均線)"
+        chart1.Titles("Title1").Text = GridView3.Rows(0).Cells(0).Text & "(OBV量能潮與成交價 成交量 34日均線)"
 
         '必須要把MaintainScrollPositionOnPostBack設成"false" 不然會抓不到 _top"
 
@@ -452,9 +452,9 @@ order by X軸 asc"
         sqlString = "SELECT          obvdatechange.名稱, obvdatechange.代號, obvdatechange.成交價, obvdatechange.漲幅, obvdatechange.總量, 
                             obvday34avg.day34avg AS OBV34日均線, 
                             ROUND((obvdatechange.近1期obv + obvdatechange.近2期obv + obvdatechange.近3期obv + obvdatechange.近4期obv
-                             + obvdatechange.近5期obv) / 4, 0) AS 近五期增量平均, 
+                             + obvdatechange.近5期obv) / 5, 0) AS 近五期增量平均, 
                              (ROUND((obvdatechange.近1期obv + obvdatechange.近2期obv + obvdatechange.近3期obv + obvdatechange.近4期obv
-                             + obvdatechange.近5期obv) / 4, 0) - obvday34avg.day34avg)  AS [5日增量平均-34日均], 
+                             + obvdatechange.近5期obv) / 5, 0) - obvday34avg.day34avg)  AS [5日增量平均-34日均], 
                             ROUND((obvdatechange.近1期obv - obvday34avg.day34avg) / obvday34avg.day34avg * 100, 2) 
                             AS [本期增量與34日均線乖離率%], obvdatechange.產業分類, obvdatechange.交易所分類, obvdatechange.股本億, 
                             obvdatechange.日期, obvdatechange.近1期obv as 近1期obv增量, obvdatechange.近2期obv, obvdatechange.近3期obv, 
