@@ -89,11 +89,10 @@ Public Class todaydmi
         ' topno1 must parse as an integer, or CInt throws before anything is written.
         Dim n, i As Integer
         n = CInt(topno1.Text)
-        ' The loop is inclusive, so n + 1 rows are written: topno1 = 5 saves rows 0 to 5, six
-        ' stocks. GridView2.Rows holds only the current page, so n must stay below that page's row
-        ' count. With the 10-row page size, n = 10 throws, so set a larger page size first for
-        ' bigger batches.
-        For i = 0 To n
+        ' The loop writes n rows: topno1 = 5 saves rows 0 to 4, five stocks. GridView2.Rows holds
+        ' only the current page, so n must not exceed that page's row count. With the 10-row page
+        ' size, n = 11 throws, so set a larger page size first for bigger batches.
+        For i = 0 To n - 1
             Dim 股票名稱 As String = GridView2.Rows(i).Cells(1).Text
             Dim 股票代號 As String = GridView2.Rows(i).Cells(2).Text
             Dim sqlstr As String = ""

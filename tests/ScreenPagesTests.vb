@@ -76,7 +76,7 @@ Public Class TodayDmiTests
         Assert.Equal("202203", b.Field("month"))
         Assert.Equal({"聯電", "鴻海", "台積電"}, Names(b, "GridView2"))
         Screens.SelectRow(b, "GridView2", 2, "台積電", "2330")
-        b.Click("Button126", New Dictionary(Of String, String) From {{"topno1", "1"}, {"DropDownList2", "5"}})
+        b.Click("Button126", New Dictionary(Of String, String) From {{"topno1", "2"}, {"DropDownList2", "5"}})
         Assert.Contains("整批建檔完成,資料巳寫入自選股5", b.Html)
         Assert.Equal({"聯電|2303", "鴻海|2317"}, Saved("incomechar5"))
         b.Click("Button93", New Dictionary(Of String, String) From {{"TextBox11", "2"}})
