@@ -111,7 +111,7 @@ Public Class WinnewdatechartTests
         Db.Exec("stockchangedate", "DELETE FROM incomechar3; DELETE FROM incomechar5")
         Dim b As New Browser()
         b.Get(Page)
-        b.Click("Button126", New Dictionary(Of String, String) From {{"topno1", "1"}, {"DropDownList2", "3"}})
+        b.Click("Button126", New Dictionary(Of String, String) From {{"topno1", "2"}, {"DropDownList2", "3"}})
         Dim saved = Db.Query("stockchangedate", "SELECT 名稱, 代號 FROM incomechar3 ORDER BY 識別碼")
         Assert.Equal({"聯電|2303", "台塑|1301"}, saved.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "|" & r(1)).ToArray())
         b.Click("Button138", New Dictionary(Of String, String) From {{"TextBox1", "鴻"}})
