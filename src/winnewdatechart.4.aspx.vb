@@ -195,8 +195,8 @@ ORDER BY   dbo.avggold.均價黃金交叉次數 DESC, dbo.avggold.均量黃金�
         Dim mycn As New SqlConnection(constr)
         sql2 = "EXEC sp_readwin_one @name"
         Dim myda As New SqlDataAdapter(sql2, mycn)
-        ' Session("名稱") must be set before this click, since the value is sent as @name unchecked.
-        myda.SelectCommand.Parameters.AddWithValue("@name", Session("名稱"))
+        ' Without Session("名稱") @name is sent as an empty name, as the other screens do.
+        myda.SelectCommand.Parameters.AddWithValue("@name", Session("名稱") & "")
         Dim myds As New DataSet
         myda.Fill(myds, "名稱")
         GridViewone.DataSource = myds
