@@ -71,8 +71,8 @@ Public Class averagepicking
     Protected Sub Button126_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button126.Click
         Dim i As Integer
         ' The upper bound is one less than the count, so entering 3 copies rows 0 through 2, which is three stocks.
-        ' Text that is not a whole number throws, as does an index past the grid's current rows.
-        For i = 0 To CInt(topno1.Text) - 1
+        ' Text that is not a whole number throws; a count past the grid's current rows stops at its last row.
+        For i = 0 To Math.Min(CInt(topno1.Text), GridView4.Rows.Count) - 1
             Dim stockname As String = ""
             Dim stockno As String = ""
             Dim userSQLmt02 As String = ""

@@ -112,9 +112,8 @@ Public Class financingbillscount
         ' InvalidCastException before any insert.
         topnumber = topno1.Text
         ' The bound stops one short, so topno1 = 5 inserts rows 0 to 4, five stocks. GridView2.Rows
-        ' holds only the rows of the current page, so an index at or past that count throws
-        ' ArgumentOutOfRangeException after the earlier rows are already inserted.
-        For i = 0 To topnumber - 1
+        ' holds only the rows of the current page, so a larger count stops at its last row.
+        For i = 0 To Math.Min(topnumber, GridView2.Rows.Count) - 1
 
             stockname = GridView2.Rows(i).Cells(1).Text
             stockno = GridView2.Rows(i).Cells(2).Text

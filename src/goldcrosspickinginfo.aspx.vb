@@ -81,11 +81,11 @@ Partial Public Class goldcrosspickinginfo
     ''' earlier rows saved. This code does not check whether a stock is already in the list.
     ''' </summary>
     Protected Sub Button126_Click(sender As Object, e As EventArgs) Handles Button126.Click
-        ' The bounds are read once and are inclusive: an entry of 5 saves rows 0 through 5, which
-        ' is six stocks. GridView2.Rows holds only the rows of the current page, so the entry must
-        ' stay below that page's row count. Non-numeric text throws before any insert. A negative
+        ' The bounds are read once: an entry of 5 saves rows 0 through 4, which is five stocks.
+        ' GridView2.Rows holds only the rows of the current page, so a larger entry stops at that
+        ' page's last row. Non-numeric text throws before any insert. A negative
         ' number saves nothing, but the message is still written.
-        For i = 0 To CInt(topno1.Text)
+        For i = 0 To Math.Min(CInt(topno1.Text), GridView2.Rows.Count) - 1
             Dim stockname, stocknumber, insertCMD As String
             stockname = GridView2.Rows(i).Cells(1).Text
             stocknumber = GridView2.Rows(i).Cells(2).Text

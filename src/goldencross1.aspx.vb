@@ -92,12 +92,12 @@ Public Class goldencross1
 
     Protected Sub Button126_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button126.Click
 
-        ' The bound is inclusive, so a topno1 of 9 writes rows 0 through 9, ten stocks.
+        ' A topno1 of 9 writes rows 0 through 8, nine stocks.
         ' GridView2.Rows holds only the rows of the page now shown. Any count that reaches past
-        ' that page throws ArgumentOutOfRangeException, so the page size set by Button87, Button88
+        ' that page stops at its last row, so the page size set by Button87, Button88
         ' or Button93 limits how many rows can be saved. A topno1 that is not a whole number makes
         ' CInt throw before anything is written.
-        For s As Integer = 0 To CInt(topno1.Text)
+        For s As Integer = 0 To Math.Min(CInt(topno1.Text), GridView2.Rows.Count) - 1
 
             Dim insertstockname As String = ""
             Dim insertstockid As String = ""

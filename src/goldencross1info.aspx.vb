@@ -120,10 +120,9 @@ Public Class goldencross1info
         Dim no_number As String
         Dim allnumber As String = ""
         Dim stockmarket As String
-        ' The bound is inclusive: topno1 = 5 inserts rows 0 to 5, which is 6 rows. The text is
-        ' converted to Integer implicitly, so non-numeric input throws. Rows only holds the
-        ' current page, so topno1 must be below the page's row count or Rows(print001) throws.
-        For print001 = 0 To topno1.Text
+        ' topno1 = 5 inserts rows 0 to 4, which is 5 rows. Non-numeric input throws in CInt.
+        ' Rows only holds the current page, so a larger topno1 stops at the page's last row.
+        For print001 = 0 To Math.Min(CInt(topno1.Text), GridView2.Rows.Count) - 1
             name = GridView2.Rows(print001).Cells(1).Text
             no_number = GridView2.Rows(print001).Cells(2).Text
             allnumber = ""

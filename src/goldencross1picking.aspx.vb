@@ -104,9 +104,9 @@ Public Class goldencross1picking
         no = Me.topno1.Text
 
         ' The loop runs from 0 to no - 1, so it writes no rows. Entering 5 writes rows 0
-        ' to 4, which is five rows. Rows holds only the rows of the current page, so no must not
-        ' exceed the number of rows shown there. Otherwise Rows(m) throws partway through.
-        For m = 0 To no - 1
+        ' to 4, which is five rows. Rows holds only the rows of the current page, so a larger no
+        ' stops at the last row shown there.
+        For m = 0 To Math.Min(no, GridView2.Rows.Count) - 1
             Dim stockname As String = ""
             Dim no1 As String = ""
             ' The code is taken untrimmed here, unlike in the selection handlers, so any spaces in

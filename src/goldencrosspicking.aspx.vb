@@ -95,10 +95,9 @@ Public Class goldencrosspicking
         topCount = CStr(topno1.Text)
         Dim iii As Integer = 0
         ' The bound is exclusive, so topno1 = 10 inserts rows 0 to 9, which is 10 stocks. Rows
-        ' holds only the rows on the current page. Once iii passes the last row on that page,
-        ' Rows(iii) throws, so the page size set by Button87, Button88 or Button93 caps how many
-        ' rows can be added.
-        Do While iii < (topCount)
+        ' holds only the rows on the current page, so the loop stops at the last row on that page,
+        ' and the page size set by Button87, Button88 or Button93 caps how many rows can be added.
+        Do While iii < Math.Min(CInt(topCount), GridView2.Rows.Count)
             Dim incomename As String = GridView2.Rows(iii).Cells(1).Text
             Dim incomeno As String = GridView2.Rows(iii).Cells(2).Text
             Dim jj As String = ""

@@ -109,11 +109,11 @@ Public Class goldencrosspicking1
 
     Protected Sub Button126_Click(sender As Object, e As EventArgs) Handles Button126.Click
 
-        ' The bound is inclusive, so topno1 = 4 writes rows 0 to 4, which is five stocks. Rows
-        ' holds only the page the grid is showing now, so topno1 must be below that page's row
-        ' count. With the PageSize of 10 set by Button87, the largest working value is 9. Empty or
+        ' topno1 = 4 writes rows 0 to 3, which is four stocks. Rows
+        ' holds only the page the grid is showing now, so a larger topno1 stops at that page's last
+        ' row, the tenth with the PageSize of 10 set by Button87. Empty or
         ' non-numeric text makes CInt throw before anything is written.
-        For i = 0 To CInt(topno1.Text)
+        For i = 0 To Math.Min(CInt(topno1.Text), GridView2.Rows.Count) - 1
             Dim cstock As String = GridView2.Rows(i).Cells(1).Text
             Dim cno As String = GridView2.Rows(i).Cells(2).Text
             Dim elementbefore As String = ""

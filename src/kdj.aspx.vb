@@ -101,10 +101,9 @@ Public Class kdj
     ''' </summary>
     Protected Sub Button126_Click(sender As Object, e As EventArgs) Handles Button126.Click
         ' topno1.Text is converted to Integer implicitly, and non-numeric text throws before any
-        ' insert. GridView2.Rows holds only the current page. An index past its last row throws
-        ' partway through the loop, and rows already inserted stay, because each insert commits
-        ' separately. Button88 puts up to 3000 rows on one page first.
-        For rownumber As Integer = 0 To topno1.Text
+        ' insert. GridView2.Rows holds only the current page, so a larger count stops at its last
+        ' row. Button88 puts up to 3000 rows on one page first.
+        For rownumber As Integer = 0 To Math.Min(CInt(topno1.Text), GridView2.Rows.Count) - 1
             Dim title As String = GridView2.Rows(rownumber).Cells(1).Text
             Dim title1 As String = GridView2.Rows(rownumber).Cells(2).Text
             Dim strSQL As String = ""

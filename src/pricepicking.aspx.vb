@@ -105,11 +105,10 @@ Public Class pricepicking
     ''' is already in the table.
     ''' </summary>
     Protected Sub Button126_Click(sender As Object, e As EventArgs) Handles Button126.Click
-        ' The bound is inclusive: topno1 = 9 writes ten rows, indices 0 to 9. GridView2.Rows holds
-        ' only the current page, so the value must stay below that page's row count or Rows(i)
-        ' throws ArgumentOutOfRangeException. Text CInt cannot convert throws
-        ' InvalidCastException.
-        For i As Integer = 0 To CInt(topno1.Text)
+        ' topno1 = 9 writes nine rows, indices 0 to 8. GridView2.Rows holds
+        ' only the current page, so a larger value stops at that page's last row. Text CInt cannot
+        ' convert throws InvalidCastException.
+        For i As Integer = 0 To Math.Min(CInt(topno1.Text), GridView2.Rows.Count) - 1
             Dim stockname As String = GridView2.Rows(i).Cells(1).Text
             Dim stockno As String = GridView2.Rows(i).Cells(2).Text
 
@@ -907,13 +906,12 @@ ORDER BY " + 清單選取值(mysort1) + " desc, " + 清單選取值(mysort2) + "
     ''' <summary>
     ''' This works like Button126 but reads GridViewone, whose columns depend on the screen that
     ''' last filled it. Cells 1 and 2 are name and code only for the inline queries in this class.
-    ''' The inclusive bound and the current-page limit apply the same way.
+    ''' The count and the current-page limit apply the same way.
     ''' </summary>
     Protected Sub Button144_Click(sender As Object, e As EventArgs) Handles Button144.Click
 
-        ' Inclusive bound: topno1 = 4 writes five rows. The value must stay below the row count of
-        ' GridViewone's current page.
-        For i As Integer = 0 To CInt(topno1.Text)
+        ' topno1 = 4 writes four rows, up to the last row of GridViewone's current page.
+        For i As Integer = 0 To Math.Min(CInt(topno1.Text), GridViewone.Rows.Count) - 1
             Dim stockname As String = GridViewone.Rows(i).Cells(1).Text
             Dim stockno As String = GridViewone.Rows(i).Cells(2).Text
 

@@ -66,7 +66,7 @@ Public Class pricepicking1
 #End Region
 #Region "漲幅加入自選股"
     Protected Sub Button126_Click(sender As Object, e As EventArgs) Handles Button126.Click
-        For i As Integer = 0 To CInt(topno1.Text) - 1
+        For i As Integer = 0 To Math.Min(CInt(topno1.Text), GridView2.Rows.Count) - 1
             Dim name As String = GridView2.Rows(i).Cells(1).Text
             Dim no As String = GridView2.Rows(i).Cells(2).Text
             Dim addtext1 As String = ""

@@ -129,9 +129,9 @@ Partial Public Class pricepicking2
         Dim myno As Integer
         Dim myno1, myno2, mykd1 As String
         ' The loop writes topno1 rows, so topno1 = 10 writes 10 rows. Rows holds only the rows on the
-        ' current page, so with paging at 10 a value above 10 throws partway. A non-numeric topno1
+        ' current page, so with paging at 10 a value above 10 stops at the tenth row. A non-numeric topno1
         ' throws in CInt before any insert.
-        For myno = 0 To CInt(topno1.Text) - 1
+        For myno = 0 To Math.Min(CInt(topno1.Text), GridView2.Rows.Count) - 1
 
 
             myno1 = GridView2.Rows(myno).Cells(1).Text

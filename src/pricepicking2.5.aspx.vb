@@ -389,9 +389,9 @@ ORDER BY   近4期投信合計 DESC, 近4期三大法人合計 DESC,  近4期外
         ' Cleared first so a run with zero rows leaves no name from an earlier request.
         Session("charname") = ""
         ' topno1.Text is converted to a number implicitly, so non-numeric text throws before any
-        ' chart is set. GridViewone must already hold at least that many rows, or Rows(i) throws.
+        ' chart is set. A value past GridViewone's rows stops at its last row.
         ' A value of 0 skips the loop, so charname stays empty.
-        For i As Integer = 0 To topno1.Text - 1
+        For i As Integer = 0 To Math.Min(CInt(topno1.Text), GridViewone.Rows.Count) - 1
             ' Column index 1 of each listed row becomes the name filter for the chart query.
             Session("charname") = GridViewone.Rows(i).Cells(1).Text
 

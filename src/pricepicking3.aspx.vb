@@ -123,8 +123,8 @@ Public Class pricepicking3
         Dim sqlc As String = ""
         ' The loop writes topno1 rows: topno1 = 10 writes rows 0 to 9, which is 10 stocks. Rows
         ' holds only the current page of GridView2, so a number above that page's row count
-        ' throws partway through. CInt throws on text that is not a number.
-        For gg As Integer = 0 To CInt(topno1.Text) - 1
+        ' stops at its last row. CInt throws on text that is not a number.
+        For gg As Integer = 0 To Math.Min(CInt(topno1.Text), GridView2.Rows.Count) - 1
             stockname = GridView2.Rows(gg).Cells(1).Text '第一個欄位
             stockno = GridView2.Rows(gg).Cells(2).Text '第二欄字
             sqlc = ""

@@ -10,9 +10,9 @@ Partial Public Class pricepicking4
     Protected Sub Button126_Click(sender As Object, e As EventArgs) Handles Button126.Click
 
 
-        ' The bound is inclusive, so topno1 = 5 copies six rows (0 to 5); GridView2.Rows holds
-        ' only the current page, so it must have at least topno1 + 1 rows.
-        For j = 0 To CType(topno1.Text, Integer)
+        ' topno1 = 5 copies five rows (0 to 4); GridView2.Rows holds only the current page, so a
+        ' larger topno1 stops at its last row.
+        For j = 0 To Math.Min(CType(topno1.Text, Integer), GridView2.Rows.Count) - 1
             '建內容從第一欄到第四欄
             Dim nameme As String
             nameme = GridView2.Rows(j).Cells(1).Text

@@ -200,9 +200,9 @@ ORDER BY   近4期投信合計 DESC, 近4期三大法人合計 DESC,  近4期外
     Protected Sub Button160_Click(sender As Object, e As EventArgs) Handles Button160.Click
         Session("charname") = ""
         ' topno1 is text that VB converts for the subtraction. Non-numeric input throws, "0" runs
-        ' no passes, and a value above GridViewone's row count throws on Rows(j). The rows are
+        ' no passes, and a value above GridViewone's row count stops at its last row. The rows are
         ' those of the ranking bound by an earlier click.
-        For j As Integer = 0 To CInt(topno1.Text - 1)
+        For j As Integer = 0 To Math.Min(CInt(topno1.Text), GridViewone.Rows.Count) - 1
             ' The second cell of each ranked row becomes the 名稱 filter for both SqlDataSource1 and
             ' 表格資料2, so the chart and GridView3 stay on the same stock.
             Session("charname") = GridViewone.Rows(j).Cells(1).Text

@@ -90,9 +90,9 @@ Public Class todaydmi
         Dim n, i As Integer
         n = CInt(topno1.Text)
         ' The loop writes n rows: topno1 = 5 saves rows 0 to 4, five stocks. GridView2.Rows holds
-        ' only the current page, so n must not exceed that page's row count. With the 10-row page
-        ' size, n = 11 throws, so set a larger page size first for bigger batches.
-        For i = 0 To n - 1
+        ' only the current page, so a larger n stops at that page's last row. With the 10-row page
+        ' size, set a larger page size first for bigger batches.
+        For i = 0 To Math.Min(n, GridView2.Rows.Count) - 1
             Dim 股票名稱 As String = GridView2.Rows(i).Cells(1).Text
             Dim 股票代號 As String = GridView2.Rows(i).Cells(2).Text
             Dim sqlstr As String = ""

@@ -279,9 +279,9 @@ WHERE          (日期 >= @startdate) AND (股票名稱 = @name)"
         ' CInt throws on a blank or non-numeric entry.
         topno1 = CInt(Me.topno1.Text)
         ' The loop stops one short of the value, so a value of 5 adds five rows (indexes 0 to 4).
-        ' GridView2.Rows holds only the rows of the current page, so the value must not exceed that
-        ' page's row count.
-        For s = 0 To topno1 - 1
+        ' GridView2.Rows holds only the rows of the current page, so a larger value stops at that
+        ' page's last row.
+        For s = 0 To Math.Min(topno1, GridView2.Rows.Count) - 1
             key5 = GridView2.Rows(s).Cells(1).Text
             key6 = GridView2.Rows(s).Cells(2).Text
             sqlstring = ""

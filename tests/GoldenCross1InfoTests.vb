@@ -102,10 +102,10 @@ Public Class GoldenCross1InfoTests
         Db.Exec("stockchangedate", "DELETE FROM incomechar; DELETE FROM incomechar7")
         Dim b As New Browser()
         b.Get(Page)
-        b.Click("Button126", New Dictionary(Of String, String) From {{"topno1", "1"}, {"DropDownList2", "7"}})
+        b.Click("Button126", New Dictionary(Of String, String) From {{"topno1", "2"}, {"DropDownList2", "7"}})
         Dim saved = Db.Query("stockchangedate", "SELECT 名稱, 代號 FROM incomechar7 ORDER BY 識別碼")
         Assert.Equal({"台積電|2330", "聯電|2303"}, saved.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "|" & r(1)).ToArray())
-        b.Click("Button126", New Dictionary(Of String, String) From {{"topno1", "0"}, {"DropDownList2", "0"}})
+        b.Click("Button126", New Dictionary(Of String, String) From {{"topno1", "1"}, {"DropDownList2", "0"}})
         Assert.Equal("台積電", Db.Query("stockchangedate", "SELECT 名稱 FROM incomechar").Rows.Cast(Of DataRow)().Single()(0))
     End Sub
 

@@ -178,7 +178,7 @@ Public Class GoldenCrossPagesTests
         Assert.Equal("https://www.cmoney.tw/finance/technicalanalysis.aspx?s=2303", b.Link("HyperLink41"))
         Assert.Equal("點我看聯電理財寶線型", b.Text("HyperLink41"))
         Assert.Equal("淨利率聯電", b.Text("gross3"))
-        b.Click("Button126", New Dictionary(Of String, String) From {{"topno1", "1"}, {"DropDownList2", "5"}})
+        b.Click("Button126", New Dictionary(Of String, String) From {{"topno1", "2"}, {"DropDownList2", "5"}})
         Dim saved = Db.Query("stockchangedate", "SELECT 名稱, 代號 FROM incomechar5 ORDER BY 識別碼")
         Assert.Equal({"台積電|2330", "聯電|2303"}, saved.Rows.Cast(Of DataRow)().Select(Function(r) r(0) & "|" & r(1)).ToArray())
     End Sub
