@@ -119,6 +119,9 @@ Public Class View_集中市場1Controller
     Function DeleteConfirmed(ByVal id As Integer) As ActionResult
         ' The POST half of Delete, mapped to the same /Delete/5 URL by ActionName.
         Dim view_集中市場1 As View_集中市場1 = db.View_集中市場1.Find(id)
+        If IsNothing(view_集中市場1) Then
+            Return HttpNotFound()
+        End If
         db.View_集中市場1.Remove(view_集中市場1)
         db.SaveChanges()
         Return RedirectToAction("Index")

@@ -119,6 +119,9 @@ Public Class View_櫃買市場1Controller
     Function DeleteConfirmed(ByVal id As Integer) As ActionResult
         ' The POST half of Delete; ActionName lets it share the /Delete/5 URL.
         Dim view_櫃買市場1 As View_櫃買市場1 = db.View_櫃買市場1.Find(id)
+        If IsNothing(view_櫃買市場1) Then
+            Return HttpNotFound()
+        End If
         db.View_櫃買市場1.Remove(view_櫃買市場1)
         db.SaveChanges()
         Return RedirectToAction("Index")

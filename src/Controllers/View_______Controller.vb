@@ -100,6 +100,9 @@ Namespace Controllers
         <ValidateAntiForgeryToken()>
         Function DeleteConfirmed(ByVal id As Integer) As ActionResult
             Dim view_均線均量彙總 As View_均線均量彙總 = db.View_均線均量彙總.Find(id)
+            If IsNothing(view_均線均量彙總) Then
+                Return HttpNotFound()
+            End If
             db.View_均線均量彙總.Remove(view_均線均量彙總)
             db.SaveChanges()
             Return RedirectToAction("Index")

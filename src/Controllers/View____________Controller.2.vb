@@ -92,6 +92,9 @@ Namespace Controllers
         <ValidateAntiForgeryToken()>
         Function DeleteConfirmed(ByVal id As Integer) As ActionResult
             Dim view_外資排名一天_黃金交叉 As View_外資排名一天_黃金交叉 = db.View_外資排名一天_黃金交叉.Find(id)
+            If IsNothing(view_外資排名一天_黃金交叉) Then
+                Return HttpNotFound()
+            End If
             db.View_外資排名一天_黃金交叉.Remove(view_外資排名一天_黃金交叉)
             db.SaveChanges()
             Return RedirectToAction("Index")

@@ -98,6 +98,9 @@ Public Class heroesController
     <ValidateAntiForgeryToken()>
     Function DeleteConfirmed(ByVal id As Integer) As ActionResult
         Dim hero As hero = db.hero.Find(id)
+        If IsNothing(hero) Then
+            Return HttpNotFound()
+        End If
         db.hero.Remove(hero)
         db.SaveChanges()
         Return RedirectToAction("Index")

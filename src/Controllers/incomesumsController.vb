@@ -142,6 +142,9 @@ Namespace Controllers
         <ValidateAntiForgeryToken()> _
         Function DeleteConfirmed(ByVal id As Integer) As ActionResult
             Dim incomesum As incomesum = db.incomesum.Find(id)
+            If IsNothing(incomesum) Then
+                Return HttpNotFound()
+            End If
             db.incomesum.Remove(incomesum)
             db.SaveChanges()
             Return RedirectToAction("Index")

@@ -162,6 +162,9 @@ Namespace Controllers
             ' ActionName lets this POST share the Delete URL with the confirm page. A row is
             ' removed only by a posted form with a valid anti-forgery token.
             Dim stockinfo01 As stockinfo01 = db.stockinfo01.Find(id)
+            If IsNothing(stockinfo01) Then
+                Return HttpNotFound()
+            End If
             db.stockinfo01.Remove(stockinfo01)
             db.SaveChanges()
             Return RedirectToAction("info01")
