@@ -312,7 +312,7 @@ Public Class goldencross1picking
         Dim objConnection As New System.Data.SqlClient.SqlConnection(DSN)
         Dim SQL As String = "SELECT         " &
             "         dbo.View_chart20.自動編號, dbo.View_chart20.名稱, dbo.View_chart20.證券代號, " & vbCrLf &
-            "                 dbo.View_chart20.占集保庫存數總比例 AS [20張以上占集保庫存數總比例], " & vbCrLf &
+            "                 dbo.View_chart20.占集保庫存數總比例 AS [20張以下占集保庫存數總比例], " & vbCrLf &
             "                 dbo.View_chart400.占集保庫存數總比例 AS [400張以上占集保庫存數總比例], " & vbCrLf &
             "                 dbo.View_chart1000.占集保庫存數總比例 AS [1000張以上占集保庫存數總比例], dbo.View_chart20.資料日期, ROW_NUMBER() OVER " &
             "(ORDER BY dbo.View_chart20.自動編號) AS X軸" & vbCrLf &
@@ -398,7 +398,7 @@ Public Class goldencross1picking
         Dim objConnection As New System.Data.SqlClient.SqlConnection(DSN)
         Dim SQL As String = "SELECT         " &
             "         dbo.View_chart20.自動編號, dbo.View_chart20.名稱, dbo.View_chart20.證券代號, " & vbCrLf &
-            "                 dbo.View_chart20.占集保庫存數總比例 AS [20張以上占集保庫存數總比例], " & vbCrLf &
+            "                 dbo.View_chart20.占集保庫存數總比例 AS [20張以下占集保庫存數總比例], " & vbCrLf &
             "                 dbo.View_chart400.占集保庫存數總比例 AS [400張以上占集保庫存數總比例], " & vbCrLf &
             "                 dbo.View_chart1000.占集保庫存數總比例 AS [1000張以上占集保庫存數總比例], dbo.View_chart20.資料日期, ROW_NUMBER() OVER " &
             "(ORDER BY dbo.View_chart20.自動編號) AS X軸" & vbCrLf &

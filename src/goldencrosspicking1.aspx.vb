@@ -296,8 +296,7 @@ WHERE          (dbo.View_chart20.資料日期 >= 20220301) AND (dbo.View_chart20
 
     ''' <summary>
     ''' Runs the same join as 秀圖, filtered by the same Session name and fixed start date, but binds
-    ''' GridView3. Its first ratio column is aliased 20張以上占集保庫存數總比例, so the grid header differs from
-    ''' the name 秀圖 charts.
+    ''' GridView3.
     ''' </summary>
     Sub 表格資料()
 
@@ -305,7 +304,7 @@ WHERE          (dbo.View_chart20.資料日期 >= 20220301) AND (dbo.View_chart20
         Dim Conn As New SqlConnection(ConnStr)
 
         Dim sqlQuery As String = "SELECT          dbo.View_chart20.自動編號, dbo.View_chart20.名稱, dbo.View_chart20.證券代號, 
-                            dbo.View_chart20.占集保庫存數總比例 AS [20張以上占集保庫存數總比例], 
+                            dbo.View_chart20.占集保庫存數總比例 AS [20張以下占集保庫存數總比例], 
                             dbo.View_chart400.占集保庫存數總比例 AS [400張以上占集保庫存數總比例], 
                             dbo.View_chart1000.占集保庫存數總比例 AS [1000張以上占集保庫存數總比例], dbo.View_chart20.資料日期, ROW_NUMBER() OVER (ORDER BY dbo.View_chart20.自動編號) AS X軸
 FROM              dbo.View_chart20 INNER JOIN
@@ -384,7 +383,7 @@ WHERE          (dbo.View_chart20.資料日期 >= @startdate) AND (dbo.View_chart
         Dim Conn As New SqlConnection(ConnStr)
 
         Dim sqlQuery As String = "SELECT          dbo.View_chart20.自動編號, dbo.View_chart20.名稱, dbo.View_chart20.證券代號, 
-                            dbo.View_chart20.占集保庫存數總比例 AS [20張以上占集保庫存數總比例], 
+                            dbo.View_chart20.占集保庫存數總比例 AS [20張以下占集保庫存數總比例], 
                             dbo.View_chart400.占集保庫存數總比例 AS [400張以上占集保庫存數總比例], 
                             dbo.View_chart1000.占集保庫存數總比例 AS [1000張以上占集保庫存數總比例], dbo.View_chart20.資料日期, ROW_NUMBER() OVER (ORDER BY dbo.View_chart20.自動編號) AS X軸
 FROM              dbo.View_chart20 INNER JOIN

@@ -324,7 +324,7 @@ Public Class kdj
         Dim connect As String = "Data Source=dbserver.example;Initial Catalog=stockprice;Integrated Security=True"
         Dim myconnect As New SqlConnection(connect)
         Dim strSQL As String = "SELECT          dbo.View_chart20.自動編號, dbo.View_chart20.名稱, dbo.View_chart20.證券代號, " & vbCrLf _
-                               & "                            dbo.View_chart20.占集保庫存數總比例 AS [20張以上占集保庫存數總比例], " & vbCrLf _
+                               & "                            dbo.View_chart20.占集保庫存數總比例 AS [20張以下占集保庫存數總比例], " & vbCrLf _
                                & "                            dbo.View_chart400.占集保庫存數總比例 AS [400張以上占集保庫存數總比例], " & vbCrLf _
                                & "                            dbo.View_chart1000.占集保庫存數總比例 AS [1000張以上占集保庫存數總比例], dbo.View_chart20.資料日期, ROW_NUMBER() OVER (ORDER BY dbo.View_chart20.自動編號) AS X軸" & vbCrLf _
                                & "FROM              dbo.View_chart20 INNER JOIN" & vbCrLf _
@@ -396,7 +396,7 @@ Public Class kdj
         Dim connect As String = "Data Source=dbserver.example;Initial Catalog=stockprice;Integrated Security=True"
         Dim myconnect As New SqlConnection(connect)
         Dim strSQL As String = "SELECT          dbo.View_chart20.自動編號, dbo.View_chart20.名稱, dbo.View_chart20.證券代號, " & vbCrLf _
-                               & "                            dbo.View_chart20.占集保庫存數總比例 AS [20張以上占集保庫存數總比例], " & vbCrLf _
+                               & "                            dbo.View_chart20.占集保庫存數總比例 AS [20張以下占集保庫存數總比例], " & vbCrLf _
                                & "                            dbo.View_chart400.占集保庫存數總比例 AS [400張以上占集保庫存數總比例], " & vbCrLf _
                                & "                            dbo.View_chart1000.占集保庫存數總比例 AS [1000張以上占集保庫存數總比例], dbo.View_chart20.資料日期, ROW_NUMBER() OVER (ORDER BY dbo.View_chart20.自動編號) AS X軸" & vbCrLf _
                                & "FROM              dbo.View_chart20 INNER JOIN" & vbCrLf _
