@@ -68,10 +68,10 @@ order by X軸 asc"
         End If
 
 
-        ' Reads the first row of GridView3, so the query must return at least one row or the
-        ' index throws. Cells(1) is the second column, which is 名稱 in the table query because 自動編號
+        ' Reads the first row of GridView3; with no row the title is left as it was. Cells(1) is the
+        ' second column, which is 名稱 in the table query because 自動編號
         ' comes first.
-        chart1.Titles("Title1").Text = GridView3.Rows(0).Cells(1).Text & "(OBV量能潮多空淨額法_收盤價 與成交價 成交量)"
+        If GridView3.Rows.Count > 0 Then chart1.Titles("Title1").Text = GridView3.Rows(0).Cells(1).Text & "(OBV量能潮多空淨額法_收盤價 與成交價 成交量)"
         ' The string "false" converts implicitly to the Boolean False.
         MaintainScrollPositionOnPostBack = "false"
 

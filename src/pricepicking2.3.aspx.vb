@@ -160,9 +160,9 @@ order by X軸 asc"
             chart1.Series("Series3").IsValueShownAsLabel = False
             chart1.Series("Series4").IsValueShownAsLabel = False
         End If
-        ' Must run after 表格資料1, which binds GridView3. It reads the second row, so it throws when
-        ' the query returns fewer than two rows.
-        chart1.Titles("Title1").Text = Me.GridView3.Rows(1).Cells(1).Text & "(成交價 標準差1.5倍)"
+        ' Must run after 表格資料1, which binds GridView3. It reads the first row; with no row the
+        ' title is left as it was.
+        If GridView3.Rows.Count > 0 Then chart1.Titles("Title1").Text = Me.GridView3.Rows(0).Cells(1).Text & "(成交價 標準差1.5倍)"
         Me.MaintainScrollPositionOnPostBack = "false"
         movetextbox.Focus()
     End Sub

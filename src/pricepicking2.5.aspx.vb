@@ -179,9 +179,8 @@ order by X軸 asc"
             chart1.Series("Series4").IsValueShownAsLabel = False
         End If
         表格資料1()
-        ' The title comes from the second row of GridView3, so GridView3 must have at least two
-        ' rows at this point.
-        chart1.Titles("Title1").Text = GridView3.Rows(1).Cells(1).Text + "(成交量 標準差1.5倍)"
+        ' The title comes from the first row of GridView3, if it has one at this point.
+        If GridView3.Rows.Count > 0 Then chart1.Titles("Title1").Text = GridView3.Rows(0).Cells(1).Text + "(成交量 標準差1.5倍)"
         MaintainScrollPositionOnPostBack = "false"
         movetextbox.Focus()
     End Sub
@@ -432,8 +431,8 @@ order by X軸 asc"
                 chart1.Series("Series3").IsValueShownAsLabel = False
                 chart1.Series("Series4").IsValueShownAsLabel = False
             End If
-            ' The same two-row requirement on GridView3 applies on every pass.
-            chart1.Titles("Title1").Text = GridView3.Rows(1).Cells(1).Text + "(成交價 標準差1.5倍)"
+            ' The same first-row title is read on every pass.
+            If GridView3.Rows.Count > 0 Then chart1.Titles("Title1").Text = GridView3.Rows(0).Cells(1).Text + "(成交價 標準差1.5倍)"
             Thread.Sleep(2000)
                 MaintainScrollPositionOnPostBack = "false"
                 movetextbox.Focus()

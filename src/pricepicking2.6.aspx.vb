@@ -274,7 +274,7 @@ order by X軸 asc"
             chart1.Series("Series3").IsValueShownAsLabel = False
             chart1.Series("Series4").IsValueShownAsLabel = False
         End If
-        chart1.Titles("Title1").Text = GridView3.Rows(0).Cells(1).Text & "(kdj中的j值 + macd紅綠棒的值)"
+        If GridView3.Rows.Count > 0 Then chart1.Titles("Title1").Text = GridView3.Rows(0).Cells(1).Text & "(kdj中的j值 + macd紅綠棒的值)"
         Me.MaintainScrollPositionOnPostBack = "false"
         movetextbox.Focus()
 

@@ -318,8 +318,8 @@ order by X軸 asc"
 
         End If
         ' Reads the first row of the GridView3 grid bound just above by 表格資料1, so that call must
-        ' stay before this line and the query must return at least one row, or Rows(0) throws.
-        chart1.Titles("Title1").Text = GridView3.Rows(0).Cells(1).Text + "(成交價 標準差1.5倍)"
+        ' stay before this line; with no row the title is left as it was.
+        If GridView3.Rows.Count > 0 Then chart1.Titles("Title1").Text = GridView3.Rows(0).Cells(1).Text + "(成交價 標準差1.5倍)"
         ' The string converts to False, so the page does not restore scroll position and the focus
         ' call below moves the view to movetextbox.
         Me.MaintainScrollPositionOnPostBack = "false"

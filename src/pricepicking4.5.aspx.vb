@@ -325,9 +325,9 @@ order by X軸 asc"
         End If
 
         表格資料1()
-        ' Reads GridView3 after 表格資料1() has run; it takes the second row's second cell, so
-        ' GridView3 needs at least two rows here or the indexer throws.
-        chart1.Titles("Title1").Text = GridView3.Rows(1).Cells(1).Text & "(成交量 標準差1.5倍)"
+        ' Reads GridView3 after 表格資料1() has run; it takes the first row's second cell, if
+        ' GridView3 has a row here.
+        If GridView3.Rows.Count > 0 Then chart1.Titles("Title1").Text = GridView3.Rows(0).Cells(1).Text & "(成交量 標準差1.5倍)"
         MaintainScrollPositionOnPostBack = "false"
         movetextbox.Focus()
     End Sub

@@ -249,9 +249,9 @@ order by X軸 asc"
             End If
 
             ' Rows(0) is the first row, so the title needs at least one row from 表格資料2 for the
-            ' chosen stock and start date; with none, the indexer throws. Cells(1) is 名稱 in that
+            ' chosen stock and start date; with none, the title is left as it was. Cells(1) is 名稱 in that
             ' query's column order.
-            chart1.Titles("Title1").Text = GridView3.Rows(0).Cells(1).Text & "(成交價 標準差1.5倍)"
+            If GridView3.Rows.Count > 0 Then chart1.Titles("Title1").Text = GridView3.Rows(0).Cells(1).Text & "(成交價 標準差1.5倍)"
 
             System.Threading.Thread.Sleep(2000)
             '必須要把MaintainScrollPositionOnPostBack設成"false" 不然會抓不到 _top"
@@ -393,9 +393,9 @@ order by X軸 asc"
             chart1.Series("Series4").IsValueShownAsLabel = False
         End If
 
-        ' Needs at least one row in GridView3. Cells(0) is 名稱 here because obvdate.名稱 comes first
+        ' Reads the first row of GridView3, if any. Cells(0) is 名稱 here because obvdate.名稱 comes first
         ' in this query, unlike Cells(1) in Button160.
-        chart1.Titles("Title1").Text = GridView3.Rows(0).Cells(0).Text & "(OBV量能潮與成交價 成交量 34日均線)"
+        If GridView3.Rows.Count > 0 Then chart1.Titles("Title1").Text = GridView3.Rows(0).Cells(0).Text & "(OBV量能潮與成交價 成交量 34日均線)"
 
         '必須要把MaintainScrollPositionOnPostBack設成"false" 不然會抓不到 _top"
 
