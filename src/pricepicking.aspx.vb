@@ -756,7 +756,7 @@ FROM              avggold INNER JOIN
                             trend ON avggold.股票代號 = trend.代號
 WHERE (dbo.View_basicinfo.[總量] >=  @total) and (dbo.day1macd.macd > @daymacd) AND (dbo.day1kd.k9  > @daykd) AND (dbo.day1kd.週k9  > @weekkd) AND 
                            (dbo.day1kd.月k9  > @monthkd)
-ORDER BY " + 清單選取值(mysort1) + " desc, " + 清單選取值(mysort2) + " desc, " + 清單選取值(mysort3) + " desc"
+ORDER BY " + DescendingOnce(清單選取值(mysort1), 清單選取值(mysort2), 清單選取值(mysort3))
         Dim da As New SqlDataAdapter(strsql, myconnect1)
         ' All five thresholds go in as text from the boxes. Volume uses >=, while the macd test
         ' and the three k9 tests use strict >. With 計算66's presets, a daily k9 of exactly 50
@@ -817,7 +817,7 @@ FROM              avggold INNER JOIN
 WHERE (dbo.View_basicinfo.[總量] >=  @total) and (dbo.day1macd.macd > @daymacd) AND (dbo.day1kd.k9  > @daykd) AND (dbo.day1kd.週k9  > @weekkd) AND 
                            (dbo.day1kd.月k9  > @monthkd) AND (dbo.avggold.均價黃金交叉次數  >= @crossprice) AND (dbo.avggold.均量黃金交叉次數  >= @crossamount) AND (dbo.avggold三大法人.三大法人黃金交叉次數  >= @three)
                 AND (dbo.avggold三大法人.投信黃金交叉次數  >= @threetrust) AND (dbo.avggold三大法人.外資黃金交叉次數  >= @threeforeign) AND (dbo.View_chips5table.集中度1日 > @chips1) AND (dbo.View_chips5table.集中度5日  > @chips60) AND (dbo.View_chips5table.集中度10日  > @chips60) AND (dbo.View_chips5table.集中度20日  > @chips60) AND (dbo.View_chips5table.集中度60日  > @chips60)
-ORDER BY " + 清單選取值(mysort1) + " desc, " + 清單選取值(mysort2) + " desc, " + 清單選取值(mysort3) + " desc"
+ORDER BY " + DescendingOnce(清單選取值(mysort1), 清單選取值(mysort2), 清單選取值(mysort3))
         Dim da As New SqlDataAdapter(strsql, myconnect1)
         da.SelectCommand.Parameters.AddWithValue("@total", 總量.Text)
         da.SelectCommand.Parameters.AddWithValue("@daymacd", daymacd.Text)
@@ -880,7 +880,7 @@ FROM              avggold INNER JOIN
 WHERE (dbo.View_basicinfo.[總量] >=  @total) and (dbo.day1macd.macd > @daymacd) AND (dbo.day1kd.k9  > @daykd) AND (dbo.day1kd.週k9  > @weekkd) AND 
                            (dbo.day1kd.月k9  > @monthkd) AND (dbo.avggold.均價黃金交叉次數  >= @crossprice) AND (dbo.avggold.均量黃金交叉次數  >= @crossamount) AND (dbo.avggold三大法人.三大法人黃金交叉次數  >= @three)
                 AND (dbo.avggold三大法人.投信黃金交叉次數  >= @threetrust) AND (dbo.avggold三大法人.外資黃金交叉次數  >= @threeforeign)
-ORDER BY " + 清單選取值(mysort1) + " desc, " + 清單選取值(mysort2) + " desc, " + 清單選取值(mysort3) + " desc"
+ORDER BY " + DescendingOnce(清單選取值(mysort1), 清單選取值(mysort2), 清單選取值(mysort3))
         Dim da As New SqlDataAdapter(strsql, myconnect1)
         da.SelectCommand.Parameters.AddWithValue("@total", 總量.Text)
         da.SelectCommand.Parameters.AddWithValue("@daymacd", daymacd.Text)

@@ -628,7 +628,7 @@ FROM              dbo.avggold INNER JOIN
                             dbo.trend ON dbo.avggold.股票代號 = dbo.trend.代號
 WHERE (dbo.View_basicinfo.[總量] >=  @total) and (dbo.day1macd.macd > @daymacd) AND (dbo.day1kd.k9  > @daykd) AND (dbo.day1kd.週k9  > @weekkd) AND 
                            (dbo.day1kd.月k9  > @monthkd)
-ORDER BY " + mysort1.SelectedValue + " desc, " + mysort2.SelectedValue + " desc, " + mysort3.SelectedValue + " desc"
+ORDER BY " + DescendingOnce(mysort1.SelectedValue, mysort2.SelectedValue, mysort3.SelectedValue)
 
         Dim sqldataadapter As New SqlDataAdapter(SqlStatement, myconnCount)
         sqldataadapter.SelectCommand.Parameters.AddWithValue("@total", 總量.Text)
@@ -693,7 +693,7 @@ FROM              dbo.avggold INNER JOIN
 WHERE (dbo.View_basicinfo.[總量] >=  @total) and (dbo.day1macd.macd > @daymacd) AND (dbo.day1kd.k9  > @daykd) AND (dbo.day1kd.週k9  > @weekkd) AND 
                            (dbo.day1kd.月k9  > @monthkd) AND (dbo.avggold.均價黃金交叉次數  >= @crossprice) AND (dbo.avggold.均量黃金交叉次數  >= @crossamount) AND (dbo.avggold三大法人.三大法人黃金交叉次數  >= @three)
                 AND (dbo.avggold三大法人.投信黃金交叉次數  >= @threeinvest) AND (dbo.avggold三大法人.外資黃金交叉次數  >= @threeforeign) AND (dbo.View_chips5table.集中度1日 > @chips1) AND (dbo.View_chips5table.集中度5日  > @chips60) AND (dbo.View_chips5table.集中度10日  > @chips60) AND (dbo.View_chips5table.集中度20日  > @chips60) AND (dbo.View_chips5table.集中度60日  > @chips60)
-ORDER BY " + mysort1.SelectedValue + " desc, " + mysort2.SelectedValue + " desc, " + mysort3.SelectedValue + " desc"
+ORDER BY " + DescendingOnce(mysort1.SelectedValue, mysort2.SelectedValue, mysort3.SelectedValue)
 
         Dim sqldataadapter As New SqlDataAdapter(SqlStatement, myconnCount)
         sqldataadapter.SelectCommand.Parameters.AddWithValue("@total", 總量.Text)
@@ -766,7 +766,7 @@ FROM              dbo.avggold INNER JOIN
 WHERE (dbo.View_basicinfo.[總量] >=  @total) and (dbo.day1macd.macd > @daymacd) AND (dbo.day1kd.k9  > @daykd) AND (dbo.day1kd.週k9  > @weekkd) AND 
                            (dbo.day1kd.月k9  > @monthkd) AND (dbo.avggold.均價黃金交叉次數  >= @crossprice) AND (dbo.avggold.均量黃金交叉次數  >= @crossamount) AND (dbo.avggold三大法人.三大法人黃金交叉次數  >= @three)
                 AND (dbo.avggold三大法人.投信黃金交叉次數  >= @threeinvest) AND (dbo.avggold三大法人.外資黃金交叉次數  >= @threeforeign)
-ORDER BY " + mysort1.SelectedValue + " desc, " + mysort2.SelectedValue + " desc, " + mysort3.SelectedValue + " desc"
+ORDER BY " + DescendingOnce(mysort1.SelectedValue, mysort2.SelectedValue, mysort3.SelectedValue)
 
         Dim sqldataadapter As New SqlDataAdapter(SqlStatement, myconnCount)
         sqldataadapter.SelectCommand.Parameters.AddWithValue("@total", 總量.Text)

@@ -438,7 +438,7 @@ FROM              dbo.avggold INNER JOIN
                             dbo.trend ON dbo.avggold.股票代號 = dbo.trend.代號
 WHERE (dbo.View_basicinfo.[總量] >=  @total) and (dbo.day1macd.macd > @daymacd) AND (dbo.day1kd.k9  > @daykd) AND (dbo.day1kd.週k9  > @weekkd) AND 
                            (dbo.day1kd.月k9  > @monthkd)
-ORDER BY " & SortColumn(mysort1) & " desc, " & SortColumn(mysort2) & " desc, " & SortColumn(mysort3) & " desc"
+ORDER BY " & DescendingOnce(SortColumn(mysort1), SortColumn(mysort2), SortColumn(mysort3))
 
         Dim Sda As SqlDataAdapter = New SqlDataAdapter(SqlStr, Con)
         ' The values are sent as strings and converted by SQL Server to the column type. Empty or

@@ -766,7 +766,7 @@ Public Class pricepicking3
                          "                            dbo.trend ON dbo.avggold.股票代號 = dbo.trend.代號" & vbCrLf &
                          "WHERE (dbo.View_basicinfo.[總量] >=  @volume) and (dbo.day1macd.macd > @macd) AND (dbo.day1kd.k9  > @dayk) AND (dbo.day1kd.週k9  > @weekk) AND " & vbCrLf &
                         "                           (dbo.day1kd.月k9  > @monthk)" & vbCrLf &
-                         "ORDER BY " & QuoteIdentifier(mysort1.SelectedValue) & " desc, " & QuoteIdentifier(mysort2.SelectedValue) & " desc, " & QuoteIdentifier(mysort3.SelectedValue) & " desc"
+                         "ORDER BY " & DescendingOnce(QuoteIdentifier(mysort1.SelectedValue), QuoteIdentifier(mysort2.SelectedValue), QuoteIdentifier(mysort3.SelectedValue))
 
         Dim da As New SqlDataAdapter(strSql, conn)
         ' CDbl parses with the server's current culture and throws on blank or non-numeric text,
@@ -838,7 +838,7 @@ Public Class pricepicking3
                          "WHERE (dbo.View_basicinfo.[總量] >=  @volume) and (dbo.day1macd.macd > @macd) AND (dbo.day1kd.k9  > @dayk) AND (dbo.day1kd.週k9  > @weekk) AND " & vbCrLf &
                         "                           (dbo.day1kd.月k9  > @monthk) AND (dbo.avggold.均價黃金交叉次數  >= @crossprice) AND (dbo.avggold.均量黃金交叉次數  >= @crossamount) AND (dbo.avggold三大法人.三大法人黃金交叉次數  >= @three)" & vbCrLf &
                          "                AND (dbo.avggold三大法人.投信黃金交叉次數  >= @threeinvest) AND (dbo.avggold三大法人.外資黃金交叉次數  >= @threeforeign) AND (dbo.View_chips5table.集中度1日 > @chips1) AND (dbo.View_chips5table.集中度5日  > @chips60) AND (dbo.View_chips5table.集中度10日  > @chips60) AND (dbo.View_chips5table.集中度20日  > @chips60) AND (dbo.View_chips5table.集中度60日  > @chips60)" & vbCrLf &
-                         "ORDER BY " & QuoteIdentifier(mysort1.SelectedValue) & " desc, " & QuoteIdentifier(mysort2.SelectedValue) & " desc, " & QuoteIdentifier(mysort3.SelectedValue) & " desc"
+                         "ORDER BY " & DescendingOnce(QuoteIdentifier(mysort1.SelectedValue), QuoteIdentifier(mysort2.SelectedValue), QuoteIdentifier(mysort3.SelectedValue))
 
         Dim da As New SqlDataAdapter(strSql, conn)
         da.SelectCommand.Parameters.AddWithValue("@volume", CDbl(總量.Text))
@@ -914,7 +914,7 @@ Public Class pricepicking3
                          "WHERE (dbo.View_basicinfo.[總量] >=  @volume) and (dbo.day1macd.macd > @macd) AND (dbo.day1kd.k9  > @dayk) AND (dbo.day1kd.週k9  > @weekk) AND " & vbCrLf &
                         "                           (dbo.day1kd.月k9  > @monthk) AND (dbo.avggold.均價黃金交叉次數  >= @crossprice) AND (dbo.avggold.均量黃金交叉次數  >= @crossamount) AND (dbo.avggold三大法人.三大法人黃金交叉次數  >= @three)" & vbCrLf &
                          "                AND (dbo.avggold三大法人.投信黃金交叉次數  >= @threeinvest) AND (dbo.avggold三大法人.外資黃金交叉次數  >= @threeforeign)" & vbCrLf &
-                         "ORDER BY " & QuoteIdentifier(mysort1.SelectedValue) & " desc, " & QuoteIdentifier(mysort2.SelectedValue) & " desc, " & QuoteIdentifier(mysort3.SelectedValue) & " desc"
+                         "ORDER BY " & DescendingOnce(QuoteIdentifier(mysort1.SelectedValue), QuoteIdentifier(mysort2.SelectedValue), QuoteIdentifier(mysort3.SelectedValue))
 
         Dim da As New SqlDataAdapter(strSql, conn)
         da.SelectCommand.Parameters.AddWithValue("@volume", CDbl(總量.Text))
