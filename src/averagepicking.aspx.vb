@@ -80,8 +80,8 @@ Public Class averagepicking
 
             ' Column 1 holds the name and column 2 the code, as in the selection handler, but here
             ' the code is not trimmed.
-            stockname = GridView4.Rows.Item(i).Cells(1).Text
-            stockno = GridView4.Rows.Item(i).Cells(2).Text
+            stockname = CellValue(GridView4.Rows.Item(i).Cells(1))
+            stockno = CellValue(GridView4.Rows.Item(i).Cells(2))
             '-------------------
             Select Case DropDownList2.SelectedValue
                 Case "0"

@@ -115,8 +115,8 @@ Public Class financingbillscount
         ' holds only the rows of the current page, so a larger count stops at its last row.
         For i = 0 To Math.Min(topnumber, GridView2.Rows.Count) - 1
 
-            stockname = GridView2.Rows(i).Cells(1).Text
-            stockno = GridView2.Rows(i).Cells(2).Text
+            stockname = CellValue(GridView2.Rows(i).Cells(1))
+            stockno = CellValue(GridView2.Rows(i).Cells(2))
 
 
             Dim mystring8 As String
@@ -859,10 +859,9 @@ ORDER BY   日kd黃金交叉 ASC, macd ASC"
         ' added to the watchlist.
         For Each mytable As GridViewRow In GridViewone.Rows
 
-            ' Cell text is the rendered text: an empty cell reads as "&nbsp;", and that string is
-            ' what gets stored.
-            stockname = mytable.Cells(1).Text
-            stockno = mytable.Cells(2).Text
+            ' CellValue decodes the rendered cell text, so an empty cell is stored as "".
+            stockname = CellValue(mytable.Cells(1))
+            stockno = CellValue(mytable.Cells(2))
 
 
             Dim mystring5 As String

@@ -87,8 +87,8 @@ Partial Public Class goldcrosspickinginfo
         ' number saves nothing, but the message is still written.
         For i = 0 To Math.Min(CInt(topno1.Text), GridView2.Rows.Count) - 1
             Dim stockname, stocknumber, insertCMD As String
-            stockname = GridView2.Rows(i).Cells(1).Text
-            stocknumber = GridView2.Rows(i).Cells(2).Text
+            stockname = CellValue(GridView2.Rows(i).Cells(1))
+            stocknumber = CellValue(GridView2.Rows(i).Cells(2))
             insertCMD = ""
             ' The value picks one of thirty tables, incomechar and incomechar1 to incomechar29.
             ' Any other value leaves only the VALUES clause, and the insert throws.

@@ -102,8 +102,8 @@ Public Class goldencross1
             Dim insertstockname As String = ""
             Dim insertstockid As String = ""
             Dim insertstock As String = ""
-            insertstockname = GridView2.Rows(s).Cells(1).Text
-            insertstockid = GridView2.Rows(s).Cells(2).Text
+            insertstockname = CellValue(GridView2.Rows(s).Cells(1))
+            insertstockid = CellValue(GridView2.Rows(s).Cells(2))
             insertstock = ""
 
             Select Case DropDownList2.SelectedValue

@@ -123,8 +123,8 @@ Public Class goldencross1info
         ' topno1 = 5 inserts rows 0 to 4, which is 5 rows. Non-numeric input throws in CInt.
         ' Rows only holds the current page, so a larger topno1 stops at the page's last row.
         For print001 = 0 To Math.Min(CInt(topno1.Text), GridView2.Rows.Count) - 1
-            name = GridView2.Rows(print001).Cells(1).Text
-            no_number = GridView2.Rows(print001).Cells(2).Text
+            name = CellValue(GridView2.Rows(print001).Cells(1))
+            no_number = CellValue(GridView2.Rows(print001).Cells(2))
             allnumber = ""
             ' Value "0" maps to incomechar and "1" to "29" map to incomechar1 to incomechar29. Any
             ' other value leaves allnumber empty, so the command becomes only the VALUES clause

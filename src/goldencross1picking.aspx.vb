@@ -111,8 +111,8 @@ Public Class goldencross1picking
             Dim no1 As String = ""
             ' The code is taken untrimmed here, unlike in the selection handlers, so any spaces in
             ' the cell go into the table.
-            no1 = Me.GridView2.Rows(m).Cells(2).Text
-            stockname = Me.GridView2.Rows(m).Cells(1).Text
+            no1 = CellValue(Me.GridView2.Rows(m).Cells(2))
+            stockname = CellValue(Me.GridView2.Rows(m).Cells(1))
             Dim sqlinsert As String = ""
             ' SelectedValue "0" maps to incomechar with no suffix, and "1" to "29" map to
             ' incomechar1 to incomechar29. Only those thirty values produce a table name.

@@ -98,8 +98,8 @@ Public Class goldencrosspicking
         ' holds only the rows on the current page, so the loop stops at the last row on that page,
         ' and the page size set by Button87, Button88 or Button93 caps how many rows can be added.
         Do While iii < Math.Min(CInt(topCount), GridView2.Rows.Count)
-            Dim incomename As String = GridView2.Rows(iii).Cells(1).Text
-            Dim incomeno As String = GridView2.Rows(iii).Cells(2).Text
+            Dim incomename As String = CellValue(GridView2.Rows(iii).Cells(1))
+            Dim incomeno As String = CellValue(GridView2.Rows(iii).Cells(2))
             Dim jj As String = ""
             ' Values "0" to "29" pick incomechar to incomechar29. Any other value leaves jj empty,
             ' and the command becomes only the VALUES clause.

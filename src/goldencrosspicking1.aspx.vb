@@ -114,8 +114,8 @@ Public Class goldencrosspicking1
         ' row, the tenth with the PageSize of 10 set by Button87. Empty or
         ' non-numeric text makes CInt throw before anything is written.
         For i = 0 To Math.Min(CInt(topno1.Text), GridView2.Rows.Count) - 1
-            Dim cstock As String = GridView2.Rows(i).Cells(1).Text
-            Dim cno As String = GridView2.Rows(i).Cells(2).Text
+            Dim cstock As String = CellValue(GridView2.Rows(i).Cells(1))
+            Dim cno As String = CellValue(GridView2.Rows(i).Cells(2))
             Dim elementbefore As String = ""
             Dim id As String = DropDownList2.SelectedValue
 

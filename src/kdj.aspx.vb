@@ -104,8 +104,8 @@ Public Class kdj
         ' insert. GridView2.Rows holds only the current page, so a larger count stops at its last
         ' row. Button88 puts up to 3000 rows on one page first.
         For rownumber As Integer = 0 To Math.Min(CInt(topno1.Text), GridView2.Rows.Count) - 1
-            Dim title As String = GridView2.Rows(rownumber).Cells(1).Text
-            Dim title1 As String = GridView2.Rows(rownumber).Cells(2).Text
+            Dim title As String = CellValue(GridView2.Rows(rownumber).Cells(1))
+            Dim title1 As String = CellValue(GridView2.Rows(rownumber).Cells(2))
             Dim strSQL As String = ""
             ' "0" maps to incomechar with no suffix, and "1" to "29" map to incomechar1 to
             ' incomechar29. Table names come only from these literals; the selected value just
@@ -857,8 +857,8 @@ Public Class kdj
     ''' </summary>
     Protected Sub Button144_Click(sender As Object, e As EventArgs) Handles Button144.Click
         For Each gvrow As GridViewRow In GridViewone.Rows
-            Dim title As String = gvrow.Cells(1).Text
-            Dim title1 As String = gvrow.Cells(2).Text
+            Dim title As String = CellValue(gvrow.Cells(1))
+            Dim title1 As String = CellValue(gvrow.Cells(2))
             Dim strSQL As String = ""
             ' Same table mapping as Button126. A value outside "0" to "29" leaves only the VALUES
             ' clause and Insert throws.

@@ -109,8 +109,8 @@ Public Class pricepicking
         ' only the current page, so a larger value stops at that page's last row. Text CInt cannot
         ' convert throws InvalidCastException.
         For i As Integer = 0 To Math.Min(CInt(topno1.Text), GridView2.Rows.Count) - 1
-            Dim stockname As String = GridView2.Rows(i).Cells(1).Text
-            Dim stockno As String = GridView2.Rows(i).Cells(2).Text
+            Dim stockname As String = CellValue(GridView2.Rows(i).Cells(1))
+            Dim stockno As String = CellValue(GridView2.Rows(i).Cells(2))
 
             Dim strsql As String = ""
             ' Values "0" to "29" map to incomechar and incomechar1 to incomechar29. Any other
@@ -912,8 +912,8 @@ ORDER BY " + DescendingOnce(清單選取值(mysort1), 清單選取值(mysort2), 
 
         ' topno1 = 4 writes four rows, up to the last row of GridViewone's current page.
         For i As Integer = 0 To Math.Min(CInt(topno1.Text), GridViewone.Rows.Count) - 1
-            Dim stockname As String = GridViewone.Rows(i).Cells(1).Text
-            Dim stockno As String = GridViewone.Rows(i).Cells(2).Text
+            Dim stockname As String = CellValue(GridViewone.Rows(i).Cells(1))
+            Dim stockno As String = CellValue(GridViewone.Rows(i).Cells(2))
 
             Dim strsql As String = ""
             Select Case DropDownList2.SelectedValue

@@ -67,8 +67,8 @@ Public Class pricepicking1
 #Region "漲幅加入自選股"
     Protected Sub Button126_Click(sender As Object, e As EventArgs) Handles Button126.Click
         For i As Integer = 0 To Math.Min(CInt(topno1.Text), GridView2.Rows.Count) - 1
-            Dim name As String = GridView2.Rows(i).Cells(1).Text
-            Dim no As String = GridView2.Rows(i).Cells(2).Text
+            Dim name As String = CellValue(GridView2.Rows(i).Cells(1))
+            Dim no As String = CellValue(GridView2.Rows(i).Cells(2))
             Dim addtext1 As String = ""
             Select Case DropDownList2.SelectedValue
                 Case "0"
@@ -791,8 +791,8 @@ ORDER BY " + DescendingOnce(mysort1.SelectedValue, mysort2.SelectedValue, mysort
 
     Protected Sub Button144_Click(sender As Object, e As EventArgs) Handles Button144.Click
         For Each GridViewRow As GridViewRow In GridViewone.Rows
-            Dim name As String = GridViewRow.Cells(1).Text
-            Dim no As String = GridViewRow.Cells(2).Text
+            Dim name As String = CellValue(GridViewRow.Cells(1))
+            Dim no As String = CellValue(GridViewRow.Cells(2))
             Dim addtext1 As String = ""
             Select Case DropDownList2.SelectedValue
                 Case "0"

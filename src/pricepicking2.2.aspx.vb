@@ -134,8 +134,8 @@ Partial Public Class pricepicking2
         For myno = 0 To Math.Min(CInt(topno1.Text), GridView2.Rows.Count) - 1
 
 
-            myno1 = GridView2.Rows(myno).Cells(1).Text
-            myno2 = GridView2.Rows(myno).Cells(2).Text
+            myno1 = CellValue(GridView2.Rows(myno).Cells(1))
+            myno2 = CellValue(GridView2.Rows(myno).Cells(2))
             mykd1 = ""
 
             ' The table name comes only from this fixed list, and the name and number go in as

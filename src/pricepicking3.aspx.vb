@@ -125,8 +125,8 @@ Public Class pricepicking3
         ' holds only the current page of GridView2, so a number above that page's row count
         ' stops at its last row. CInt throws on text that is not a number.
         For gg As Integer = 0 To Math.Min(CInt(topno1.Text), GridView2.Rows.Count) - 1
-            stockname = GridView2.Rows(gg).Cells(1).Text '第一個欄位
-            stockno = GridView2.Rows(gg).Cells(2).Text '第二欄字
+            stockname = CellValue(GridView2.Rows(gg).Cells(1)) '第一個欄位
+            stockno = CellValue(GridView2.Rows(gg).Cells(2)) '第二欄字
             sqlc = ""
 
             ' The list values "0" to "29" choose the watch-list table. "0" maps to incomechar, and
@@ -947,8 +947,8 @@ Public Class pricepicking3
         For Each c1 As GridViewRow In GridViewone.Rows
             Dim stockname As String '這兩個是用來取值的
             Dim stockno As String
-            stockname = c1.Cells(1).Text '第一個欄位
-            stockno = c1.Cells(2).Text '第二欄字
+            stockname = CellValue(c1.Cells(1)) '第一個欄位
+            stockno = CellValue(c1.Cells(2)) '第二欄字
             Dim sqlc As String = ""
 
             Select Case DropDownList2.SelectedValue

@@ -15,9 +15,9 @@ Partial Public Class pricepicking4
         For j = 0 To Math.Min(CType(topno1.Text, Integer), GridView2.Rows.Count) - 1
             '建內容從第一欄到第四欄
             Dim nameme As String
-            nameme = GridView2.Rows(j).Cells(1).Text
+            nameme = CellValue(GridView2.Rows(j).Cells(1))
             Dim stockno As String
-            stockno = GridView2.Rows(j).Cells(2).Text
+            stockno = CellValue(GridView2.Rows(j).Cells(2))
             Dim mysqlcomm As String
             mysqlcomm = ""
 

@@ -13,8 +13,8 @@ Partial Public Class pricepicking4
         For Each dr As GridViewRow In GridViewone.Rows
             ' Relies on the name being in the second cell and the code in the third; the queries
             ' written out in this class list the name column directly before the code column.
-            Dim 名稱 As String = dr.Cells(1).Text
-            Dim 代號 As String = dr.Cells(2).Text
+            Dim 名稱 As String = CellValue(dr.Cells(1))
+            Dim 代號 As String = CellValue(dr.Cells(2))
             Dim sqlstr As String = ""
             ' "0" maps to incomechar and "n" to incomechar plus n, for 1 through 29.
             Select Case DropDownList2.SelectedValue

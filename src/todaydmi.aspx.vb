@@ -93,8 +93,8 @@ Public Class todaydmi
         ' only the current page, so a larger n stops at that page's last row. With the 10-row page
         ' size, set a larger page size first for bigger batches.
         For i = 0 To Math.Min(n, GridView2.Rows.Count) - 1
-            Dim 股票名稱 As String = GridView2.Rows(i).Cells(1).Text
-            Dim 股票代號 As String = GridView2.Rows(i).Cells(2).Text
+            Dim 股票名稱 As String = CellValue(GridView2.Rows(i).Cells(1))
+            Dim 股票代號 As String = CellValue(GridView2.Rows(i).Cells(2))
             Dim sqlstr As String = ""
             ' Values 0 to 29 choose the watch list table; 0 maps to incomechar with no suffix. Any
             ' other value leaves sqlstr empty, and Insert fails on the bare VALUES clause.

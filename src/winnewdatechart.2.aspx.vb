@@ -282,8 +282,8 @@ WHERE          (日期 >= @startdate) AND (股票名稱 = @name)"
         ' GridView2.Rows holds only the rows of the current page, so a larger value stops at that
         ' page's last row.
         For s = 0 To Math.Min(topno1, GridView2.Rows.Count) - 1
-            key5 = GridView2.Rows(s).Cells(1).Text
-            key6 = GridView2.Rows(s).Cells(2).Text
+            key5 = CellValue(GridView2.Rows(s).Cells(1))
+            key6 = CellValue(GridView2.Rows(s).Cells(2))
             sqlstring = ""
             ' Values 0 to 29 map to incomechar and to incomechar1 through incomechar29. Only those
             ' values produce a table name.

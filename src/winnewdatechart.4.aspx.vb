@@ -16,11 +16,10 @@ Partial Public Class winnewdatechart
         ' Name is read from cell 1 and code from cell 2, so the grid's column layout must keep
         ' that order whichever query last filled it.
         For Each cc As GridViewRow In GridViewone.Rows
-            ' Cells(...).Text is the rendered cell text, so an empty cell arrives as &nbsp; and is
-            ' inserted as that text.
+            ' CellValue decodes the rendered cell text, so an empty cell is inserted as "".
             Dim 名稱變數, 代號變數 As String
-            名稱變數 = cc.Cells(1).Text
-            代號變數 = cc.Cells(2).Text
+            名稱變數 = CellValue(cc.Cells(1))
+            代號變數 = CellValue(cc.Cells(2))
             Dim sql1, datalist As String
             sql1 = ""
 
