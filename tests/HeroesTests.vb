@@ -36,7 +36,11 @@ Public Class HeroesTests
         Assert.Equal("智力", Db.Query("fromaccessdatabase", "SELECT 主屬性 FROM hero WHERE 識別碼 = @p0", id).Rows(0)(0))
 
         b.Get("heroes/Delete/" & id)
+        Dim again As New Browser()
+        again.Get("heroes/Delete/" & id)
         b.Submit()
+        again.Submit()
+        Assert.Equal(404, CInt(again.Response.StatusCode))
         Assert.Equal(0, Db.Query("fromaccessdatabase", "SELECT 識別碼 FROM hero WHERE 識別碼 = @p0", id).Rows.Count)
         b.Get("heroes/Index")
         Assert.DoesNotContain("宙斯", b.Html)

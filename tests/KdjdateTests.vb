@@ -76,6 +76,11 @@ Public Class KdjdateTests
         Assert.Equal({"聯電2303"}, b.Column("GridView2", 1))
         b.Click("計算30")
         Assert.Empty(Rows("poem1_stock11", "SELECT * FROM poema150_Investment"))
+        Db.Seed("poem1_stock11", "poema150_bills", "name1, mail1, word1, 時間戳記", {"聯電2303", -50, 1, 20220303})
+        Db.Seed("stockchangedate", "kdjdate25", "名稱, 當日J值, 日期", {"聯電", 80, 20220303})
+        b.Click("計算30", Pick("十日融資減少張數"))
+        Assert.Empty(Rows("poem1_stock11", "SELECT * FROM poema150_bills"))
+        Assert.Single(Rows("stockchangedate", "SELECT * FROM kdjdate25"))
     End Sub
 
     <Fact>
@@ -93,6 +98,9 @@ Public Class KdjdateTests
         Assert.Equal({"1", "4"}, {grid(2)(2), grid(2)(24)})
         b.Click("Button103", New Dictionary(Of String, String) From {{"topvalue2", "2"}, {"tablename2", "4"}})
         Assert.Equal({"聯電|2303", "台積電|2330"}, Rows("stockchangedate", "SELECT 名稱, 代號 FROM incomechar4 ORDER BY 識別碼"))
+        b.Click("Button103", New Dictionary(Of String, String) From {{"topvalue2", "9"}, {"tablename2", "4"}})
+        Assert.Contains("整批建檔完成,資料巳寫入自選股4", b.Html)
+        Assert.Equal(6, Rows("stockchangedate", "SELECT 名稱 FROM incomechar4").Length)
     End Sub
 
     <Fact>

@@ -111,6 +111,11 @@ Public Class PricepickingChartTests
             Assert.Equal({"1|0.2", "2|0.3"}, Points(b, "Series2"))
             Assert.Empty(Points(b, "Series3"))
             Assert.Equal("台積電(kdj中的j值 + macd紅綠棒的值)", Title(b))
+            b.Click("計算56", New Dictionary(Of String, String) From {{"TextBox1", "台積電"}, {"起日", "20220302"}})
+            Assert.Equal("台積電(成交價 標準差1.5倍)", Title(b))
+            b.Click("計算58", New Dictionary(Of String, String) From {{"TextBox1", "台塑"}})
+            Assert.Equal(200, CInt(b.Response.StatusCode))
+            Assert.Empty(Points(b, "Series1"))
             b.Click("Button138", New Dictionary(Of String, String) From {{"TextBox1", "台"}})
             Assert.Equal({"台積電"}, b.Column("GridViewone", 1))
         Next
@@ -140,7 +145,7 @@ Public Class PricepickingChartTests
             Db.Seed(C, "View_day" & n & "winnew", "股票代號, 三大法人" & n & "黃金交叉次數, 外資" & n & "黃金交叉次數, 投信" & n & "黃金交叉次數", {"2330", 0, 0, 0}, {"2303", 0, 0, 0}, {"1301", 0, 0, 0})
         Next
         Db.Seed(C, "basicinfo", "代號, 日期", {"2330", 20220301}, {"2330", 20220302})
-        Db.Seed(C, "obvdatechange", "名稱, 代號, 總量, 日期, 近1期obv, 近4期obv合計", {"台積電", "2330", 500, 20220302, 20, 5}, {"聯電", "2303", 300, 20220302, 40, 9}, {"台塑", "1301", 50, 20220302, 90, 1}, {"台積電", "2330", 500, 20220301, 90, 7})
+        Db.Seed(C, "obvdatechange", "名稱, 代號, 總量, 日期, 近1期obv, 近4期obv合計, 近2期obv, 近3期obv, 近4期obv, 近5期obv", {"台積電", "2330", 500, 20220302, 20, 5, 10, 10, 10, 0}, {"聯電", "2303", 300, 20220302, 40, 9, 30, 20, 10, 0}, {"台塑", "1301", 50, 20220302, 90, 1, 0, 0, 0, 0}, {"台積電", "2330", 500, 20220301, 90, 7, 0, 0, 0, 0})
         Db.Seed(C, "obvday34avg", "代號, 日期, day34avg", {"2330", 20220302, 10}, {"2303", 20220302, 10}, {"1301", 20220302, 10})
         Db.Seed(C, "RSVdate", "名稱, 代號, 日期, 總量, 當日J值", {"台積電", "2330", 20220302, 500, 10}, {"台積電", "2330", 20220301, 500, 20}, {"聯電", "2303", 20220302, 500, 60}, {"台塑", "1301", 20220302, 50, 10}, {"鴻海", "2317", 20220302, 500, 30})
         Db.Seed(C, "macdchartable", "股票代號, 日期, macd", {"2330", 20220302, 3}, {"2330", 20220301, 1}, {"2303", 20220302, 2}, {"1301", 20220302, 1}, {"2317", 20220302, 4})
@@ -177,6 +182,8 @@ Public Class PricepickingChartTests
                 Assert.True(s(2).TrimStart("*"c) = String.Join(",", names), p & " " & s(0) & ": " & String.Join(",", names) & Regex.Match(b.Html, "<title>[^<]*").Value)
             Next
             Assert.Equal({"100", "0", "50", "0", "50"}, {b.Field("總量"), b.Field("daymacd"), b.Field("daykd"), b.Field("weekkd"), b.Field("monthkd")})
+            b.Click("計算59")
+            Assert.Equal({"20", "10"}, b.Column("GridViewone", 7))
         Next
     End Sub
     <Fact>

@@ -239,6 +239,9 @@ Public Class AveragePickingTests
         b.Click("Button126", New Dictionary(Of String, String) From {{"topno1", "3"}, {"DropDownList2", "4"}})
         Assert.Contains("整批建檔完成,資料巳寫入自選股4", b.Html)
         Assert.Equal({"台積電|2330", "聯電|2303", "鴻海|2317"}, Saved("incomechar4"))
+        b.Click("Button126", New Dictionary(Of String, String) From {{"topno1", "9"}, {"DropDownList2", "4"}})
+        Assert.Contains("整批建檔完成,資料巳寫入自選股4", b.Html)
+        Assert.Equal(7, Saved("incomechar4").Length)
     End Sub
 End Class
 
