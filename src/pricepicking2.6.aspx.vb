@@ -8,10 +8,10 @@ Partial Public Class pricepicking2
 
     '標準差表格顯示
     Sub 表格資料2()
-        Dim myssql2222222sql As String = "Data Source=dbserver.example;Initial Catalog=stockchangedate;Integrated Security=True"
+        Dim connectionString As String = "Data Source=dbserver.example;Initial Catalog=stockchangedate;Integrated Security=True"
 
-        Dim conn2222222222 As New SqlConnection(myssql2222222sql)
-        Dim myyyyyyyyyycommand2 As String = "SELECT          標準差資訊2.自動編號, 標準差資訊2.名稱, 標準差資訊2.代號, basicinfo.成交價 as 成交價, basicinfo.總量 as 總量, 
+        Dim connection As New SqlConnection(connectionString)
+        Dim sqlString As String = "SELECT          標準差資訊2.自動編號, 標準差資訊2.名稱, 標準差資訊2.代號, basicinfo.成交價 as 成交價, basicinfo.總量 as 總量, 
                             標準差資訊2.五十日均價 as 均價, 標準差資訊2.均價STD, 標準差資訊2.均價上限 as 均價上限, 標準差資訊2.均價下限 as 均價下限, 
                             標準差資訊2.五十日均量, 標準差資訊2.均量STD, 標準差資訊2.均量上限, 標準差資訊2.均量下限, 
                             標準差資訊2.日期, ROW_NUMBER() OVER (ORDER BY 標準差資訊2.日期) AS X軸
@@ -19,18 +19,18 @@ FROM              標準差資訊2 INNER JOIN
                             basicinfo ON 標準差資訊2.代號 = basicinfo.代號 AND 標準差資訊2.日期 = basicinfo.日期
 WHERE          (標準差資訊2.日期 >=  @startday) AND (標準差資訊2.名稱 = @name)
 order by X軸 asc"
-        Dim myyyyyyyyyysda2222222 As New SqlDataAdapter(myyyyyyyyyycommand2, conn2222222222)
-        myyyyyyyyyysda2222222.SelectCommand.Parameters.AddWithValue("@startday", Val(起日.Text))
-        myyyyyyyyyysda2222222.SelectCommand.Parameters.AddWithValue("@name", If(Session("charname"), ""))
-        Dim myyyyyyyyyydset222222 As New DataSet
-        myyyyyyyyyysda2222222.Fill(myyyyyyyyyydset222222, "名稱")
+        Dim adapter As New SqlDataAdapter(sqlString, connection)
+        adapter.SelectCommand.Parameters.AddWithValue("@startday", Val(起日.Text))
+        adapter.SelectCommand.Parameters.AddWithValue("@name", If(Session("charname"), ""))
+        Dim dset As New DataSet
+        adapter.Fill(dset, "名稱")
 
-        GridView3.DataSource = myyyyyyyyyydset222222
+        GridView3.DataSource = dset
         GridView3.DataBind()
 
-        conn2222222222.Close()
-        myyyyyyyyyysda2222222.Dispose()
-        myyyyyyyyyydset222222.Dispose()
+        connection.Close()
+        adapter.Dispose()
+        dset.Dispose()
 
     End Sub
 
@@ -110,28 +110,28 @@ order by X軸 asc"
     End Sub
 
     Sub obv表格資料()
-        Dim myssql2222222sql As String = "Data Source=dbserver.example;Initial Catalog=stockchangedate;Integrated Security=True"
+        Dim connectionString As String = "Data Source=dbserver.example;Initial Catalog=stockchangedate;Integrated Security=True"
 
-        Dim conn2222222222 As New SqlConnection(myssql2222222sql)
-        Dim myyyyyyyyyycommand2 As String = "SELECT          obvdate.名稱, obvdate.代號, obvdate.今天成交價 AS 成交價, obvdate.obv成交量 AS OBV, obvday34avg.day34avg as 三十四日均線, 
+        Dim connection As New SqlConnection(connectionString)
+        Dim sqlString As String = "SELECT          obvdate.名稱, obvdate.代號, obvdate.今天成交價 AS 成交價, obvdate.obv成交量 AS OBV, obvday34avg.day34avg as 三十四日均線, 
                             obvdate.日期, basicinfo.總量 AS 成交量, ROW_NUMBER() OVER (ORDER BY obvdate.日期) AS X軸
 FROM              obvdate INNER JOIN
                             basicinfo ON obvdate.代號 = basicinfo.代號 AND obvdate.日期 = basicinfo.日期 LEFT OUTER JOIN
                             obvday34avg ON obvdate.代號 = obvday34avg.代號 AND obvdate.日期 = obvday34avg.日期
 WHERE          (obvdate.日期 >=  @startday) AND (obvdate.名稱 = @name)
 order by X軸 asc"
-        Dim myyyyyyyyyysda2222222 As New SqlDataAdapter(myyyyyyyyyycommand2, conn2222222222)
-        myyyyyyyyyysda2222222.SelectCommand.Parameters.AddWithValue("@startday", Val(起日.Text))
-        myyyyyyyyyysda2222222.SelectCommand.Parameters.AddWithValue("@name", TextBox1.Text)
-        Dim myyyyyyyyyydset222222 As New DataSet
-        myyyyyyyyyysda2222222.Fill(myyyyyyyyyydset222222, "名稱")
+        Dim adapter As New SqlDataAdapter(sqlString, connection)
+        adapter.SelectCommand.Parameters.AddWithValue("@startday", Val(起日.Text))
+        adapter.SelectCommand.Parameters.AddWithValue("@name", TextBox1.Text)
+        Dim dset As New DataSet
+        adapter.Fill(dset, "名稱")
 
-        GridView3.DataSource = myyyyyyyyyydset222222
+        GridView3.DataSource = dset
         GridView3.DataBind()
 
-        conn2222222222.Close()
-        myyyyyyyyyysda2222222.Dispose()
-        myyyyyyyyyydset222222.Dispose()
+        connection.Close()
+        adapter.Dispose()
+        dset.Dispose()
 
     End Sub
 
@@ -212,27 +212,27 @@ order by X軸 asc"
     End Sub
 
     Sub obva表格資料()
-        Dim myssql2222222sql As String = "Data Source=dbserver.example;Initial Catalog=stockchangedate;Integrated Security=True"
+        Dim connectionString As String = "Data Source=dbserver.example;Initial Catalog=stockchangedate;Integrated Security=True"
 
-        Dim conn2222222222 As New SqlConnection(myssql2222222sql)
-        Dim myyyyyyyyyycommand2 As String = "SELECT    obvdatea.自動編號, obvdatea.名稱, obvdatea.代號, obvdatea.今天成交價 as 成交價, obvdatea.obv成交量 as OBV, obvdatea.日期, 
+        Dim connection As New SqlConnection(connectionString)
+        Dim sqlString As String = "SELECT    obvdatea.自動編號, obvdatea.名稱, obvdatea.代號, obvdatea.今天成交價 as 成交價, obvdatea.obv成交量 as OBV, obvdatea.日期, 
                             basicinfo.總量 as 成交量, ROW_NUMBER() OVER (ORDER BY obvdatea.日期) AS X軸
 FROM              obvdatea INNER JOIN
                             basicinfo ON obvdatea.代號 = basicinfo.代號 AND obvdatea.日期 = basicinfo.日期
 WHERE          (obvdatea.日期 >=  @startday) AND (obvdatea.名稱 = @name)
 order by X軸 asc"
-        Dim myyyyyyyyyysda2222222 As New SqlDataAdapter(myyyyyyyyyycommand2, conn2222222222)
-        myyyyyyyyyysda2222222.SelectCommand.Parameters.AddWithValue("@startday", Val(起日.Text))
-        myyyyyyyyyysda2222222.SelectCommand.Parameters.AddWithValue("@name", TextBox1.Text)
-        Dim myyyyyyyyyydset222222 As New DataSet
-        myyyyyyyyyysda2222222.Fill(myyyyyyyyyydset222222, "名稱")
+        Dim adapter As New SqlDataAdapter(sqlString, connection)
+        adapter.SelectCommand.Parameters.AddWithValue("@startday", Val(起日.Text))
+        adapter.SelectCommand.Parameters.AddWithValue("@name", TextBox1.Text)
+        Dim dset As New DataSet
+        adapter.Fill(dset, "名稱")
 
-        GridView3.DataSource = myyyyyyyyyydset222222
+        GridView3.DataSource = dset
         GridView3.DataBind()
 
-        conn2222222222.Close()
-        myyyyyyyyyysda2222222.Dispose()
-        myyyyyyyyyydset222222.Dispose()
+        connection.Close()
+        adapter.Dispose()
+        dset.Dispose()
 
     End Sub
 
@@ -281,10 +281,10 @@ order by X軸 asc"
     End Sub
 
     Sub Macdj表格資料()
-        Dim myssql2222222sql As String = "Data Source=dbserver.example;Initial Catalog=stockchangedate;Integrated Security=True"
+        Dim connectionString As String = "Data Source=dbserver.example;Initial Catalog=stockchangedate;Integrated Security=True"
 
-        Dim conn2222222222 As New SqlConnection(myssql2222222sql)
-        Dim myyyyyyyyyycommand2 As String = "SELECT   dbo.RSVdate.自動編號,dbo.RSVdate.名稱, dbo.RSVdate.代號, dbo.RSVdate.成交價 as 成交價, dbo.RSVdate.漲幅, 
+        Dim connection As New SqlConnection(connectionString)
+        Dim sqlString As String = "SELECT   dbo.RSVdate.自動編號,dbo.RSVdate.名稱, dbo.RSVdate.代號, dbo.RSVdate.成交價 as 成交價, dbo.RSVdate.漲幅, 
                             dbo.RSVdate.總量, dbo.RSVdate.當日K值, dbo.RSVdate.當日D值, dbo.RSVdate.當日J值, dbo.macdchartable.macd, 
                             dbo.RSVdate.產業分類, dbo.RSVdate.交易所分類, dbo.RSVdate.股本億, dbo.RSVdate.日期, ROW_NUMBER() OVER (ORDER BY dbo.RSVdate.日期) AS X軸
 FROM              dbo.macdchartable INNER JOIN
@@ -292,18 +292,18 @@ FROM              dbo.macdchartable INNER JOIN
                             dbo.macdchartable.日期 = dbo.RSVdate.日期
 WHERE          (dbo.RSVdate.日期 >=  @startday) AND (dbo.RSVdate.名稱 = @name)
 order by X軸 asc"
-        Dim myyyyyyyyyysda2222222 As New SqlDataAdapter(myyyyyyyyyycommand2, conn2222222222)
-        myyyyyyyyyysda2222222.SelectCommand.Parameters.AddWithValue("@startday", Val(起日.Text))
-        myyyyyyyyyysda2222222.SelectCommand.Parameters.AddWithValue("@name", TextBox1.Text)
-        Dim myyyyyyyyyydset222222 As New DataSet
-        myyyyyyyyyysda2222222.Fill(myyyyyyyyyydset222222, "名稱")
+        Dim adapter As New SqlDataAdapter(sqlString, connection)
+        adapter.SelectCommand.Parameters.AddWithValue("@startday", Val(起日.Text))
+        adapter.SelectCommand.Parameters.AddWithValue("@name", TextBox1.Text)
+        Dim dset As New DataSet
+        adapter.Fill(dset, "名稱")
 
-        GridView3.DataSource = myyyyyyyyyydset222222
+        GridView3.DataSource = dset
         GridView3.DataBind()
 
-        conn2222222222.Close()
-        myyyyyyyyyysda2222222.Dispose()
-        myyyyyyyyyydset222222.Dispose()
+        connection.Close()
+        adapter.Dispose()
+        dset.Dispose()
 
     End Sub
 
