@@ -92,12 +92,12 @@ Public Class goldencrosspicking
     Protected Sub Button126_Click(sender As Object, e As EventArgs) Handles Button126.Click
         Dim topCount As Integer
         ' Non-numeric text in topno1 throws here, before any row is inserted.
-        topCount = CStr(topno1.Text)
+        topCount = topno1.Text
         Dim iii As Integer = 0
         ' The bound is exclusive, so topno1 = 10 inserts rows 0 to 9, which is 10 stocks. Rows
         ' holds only the rows on the current page, so the loop stops at the last row on that page,
         ' and the page size set by Button87, Button88 or Button93 caps how many rows can be added.
-        Do While iii < Math.Min(CInt(topCount), GridView2.Rows.Count)
+        Do While iii < Math.Min(topCount, GridView2.Rows.Count)
             Dim incomename As String = CellValue(GridView2.Rows(iii).Cells(1))
             Dim incomeno As String = CellValue(GridView2.Rows(iii).Cells(2))
             Dim jj As String = ""
@@ -217,9 +217,9 @@ Public Class goldencrosspicking
         GridView2.AllowPaging = True
         ' TextBox11 is converted to Integer. Non-numeric text throws, and GridView rejects a page
         ' size below 1.
-        GridView2.PageSize = CStr(TextBox11.Text)
+        GridView2.PageSize = TextBox11.Text
         GridView2.AllowPaging = True
-        GridView2.PageSize = CStr(TextBox11.Text)
+        GridView2.PageSize = TextBox11.Text
     End Sub
 
     '圖2a
