@@ -151,10 +151,13 @@ Public Class 綜合Tests
     End Sub
 
     ''' <summary>三天, 五天, 十天, 二十天: Index lists the session's stock by 識別碼; Index1 lists every stock when a name is set and
-    ''' nothing without one; each 自選股 action ranks the stocks of incomechar by 主力加法人比率合計.</summary>
+    ''' nothing without one; each 自選股N action ranks the stocks of incomecharN by 主力加法人比率合計.</summary>
     <Fact>
     Public Sub LongerPeriodsListByNameAllAndWatchList()
-        Db.Seed(Catalog, "incomechar", "代號", {2330}, {1301})
+        Db.Seed(Catalog, "incomechar", "代號", {2303})
+        For Each n In {2, 3, 4, 5}
+            Db.Seed(Catalog, "incomechar" & n, "代號", {2330}, {1301})
+        Next
         Dim b = WithStock("台積電")
         For Each p In {({"綜合三天", "自選股2"}), ({"綜合五天", "自選股3"}), ({"綜合十天", "自選股4"}), ({"綜合二十天", "自選股5"})}
             Db.Seed(Catalog, p(0), "名稱, 代號, 主力加法人比率合計", {"聯電", 2303, 1.0}, {"台積電", 2330, 2.0}, {"台塑", 1301, 3.0}, {"台積電", 2330, 4.0})

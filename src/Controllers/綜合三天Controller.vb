@@ -38,11 +38,11 @@ Public Class 綜合三天Controller
         Dim bs As String = Session("名稱")
         Dim bu As String = Session("月份")
         Dim bx As String = Session("季份")
-        ' The inner join drops stocks with no incomechar row. A code matching several incomechar
+        ' The inner join drops stocks with no incomechar2 row. A code matching several incomechar2
         ' rows appears once per match and can fill several of the 50 slots. Ordering and Take run
         ' in SQL and return the 50 highest ratios.
         Return View((From cust In (From s In db.綜合三天
-                                   Join s2 In db.incomechar
+                                   Join s2 In db.incomechar2
                                    On s.代號 Equals s2.代號
                                    Select s)
                      Order By cust.主力加法人比率合計 Descending

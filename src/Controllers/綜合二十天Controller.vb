@@ -54,10 +54,10 @@ Public Class 綜合二十天Controller
         Dim bs As String = Session("名稱")
         Dim bu As String = Session("月份")
         Dim bx As String = Session("季份")
-        ' Only stocks with a matching incomechar code are kept. Each extra incomechar row for a
+        ' Only stocks with a matching incomechar5 code are kept. Each extra incomechar5 row for a
         ' code repeats that stock in the ranking before Take(50) cuts the list.
         Return View((From cust In (From s In db.綜合二十天
-                                   Join s2 In db.incomechar
+                                   Join s2 In db.incomechar5
                                    On s.代號 Equals s2.代號
                                    Select s)
                      Order By cust.主力加法人比率合計 Descending

@@ -37,7 +37,7 @@ Public Class 綜合十天Controller
         Dim 客戶名稱 As String = Me.Session("名稱")
         Dim 客戶月份 As String = Me.Session("月份")
         Dim 客戶季份 As String = Me.Session("季份")
-        Return View(From s In db.綜合十天 Join s2 In db.incomechar On s.代號 Equals s2.代號 Select cust = s Order By cust.主力加法人比率合計 Descending Select cust Take 50)
+        Return View(From s In db.綜合十天 Join s2 In db.incomechar4 On s.代號 Equals s2.代號 Select cust = s Order By cust.主力加法人比率合計 Descending Select cust Take 50)
     End Function
 
     ' GET: 綜合十天/Details/5
