@@ -114,9 +114,10 @@ Partial Public Class kdjdate
                     strsql = "SELECT top (@top) 自動編號, 名稱 + 代號 AS 股票名稱代號, 外資, 投信, 日期 FROM [threemastervalue] where  (外資 > @foreign) AND (投信 > @trust) and 日期 = @date order by 外資 " & sortorder
                     selcmd.Parameters.AddWithValue("@foreign", CDec(外資買超.Text))
                     selcmd.Parameters.AddWithValue("@trust", CDec(投信買超.Text))
-                Case "三大法人買賣超張數"
-                    ' This option always sorts descending and ignores DropDownList1. Each name1
-                    ' collapses to one row, and its word1 values are summed for that date.
+                Case "三大法人買賣超張數", "投信持股比率", "外資持股比率"
+                    ' These options always sort descending and ignore DropDownList1. Each name1
+                    ' collapses to one row, and its word1 values are summed for that date, in the
+                    ' poem table of the option's own catalog.
                     strsql = "SELECT top (@top) COUNT(name1) AS 名次, name1 as 股票代號名稱, SUM(word1) as 買賣超張數愈大愈好 FROM poem WHERE (時間戳記 = @date ) GROUP BY name1 ORDER BY SUM(word1) desc"
                 Case "四季紅"
                     ' This option always sorts descending by 集中度1日. 總量 must be at least the value

@@ -40,9 +40,9 @@ Partial Public Class kdjdate
                 protal = "Data Source=db01.example;Initial Catalog=poem1_stock10;Integrated Security=True"
             Case "四季紅"
                 protal = "Data Source=db01.example;Initial Catalog=stockchangefour;Integrated Security=True"
-            ' Execution still continues into the Try block after this prompt.
             Case Else
                 Response.Write("請重新選取其他選項")
+                Exit Sub
         End Select
 
         Try
@@ -66,13 +66,14 @@ Partial Public Class kdjdate
                 Case "土洋同買外資"
                     sql = "SELECT 自動編號, 名稱 + 代號 AS 股票名稱代號, 外資, 投信, 日期 FROM threemastervalue where ((外資 > @foreign) AND (投信 > @invest) and 日期 = @start) order by 外資 desc"
                 ' 投信連買 and 外資連買 use the same filter as the 土洋同買 pair and differ only in the table
-                ' they are stored into. They have no case in the connection Select above.
+                ' they are stored into.
                 Case "投信連買"
                     sql = "SELECT 自動編號, 名稱 + 代號 AS 股票名稱代號, 投信, 外資, 日期 FROM threemastervalue where ((外資 > @foreign) AND (投信 > @invest) and 日期 = @start) order by 投信 desc"
                 Case "外資連買"
                     sql = "SELECT 自動編號, 名稱 + 代號 AS 股票名稱代號, 外資, 投信, 日期 FROM threemastervalue where ((外資 > @foreign) AND (投信 > @invest) and 日期 = @start) order by 外資 desc"
                 Case Else
                     Response.Write("請重新選取其他選項")
+                    Exit Sub
             End Select
 
             ' Command String 建構指令字串
@@ -99,8 +100,8 @@ Partial Public Class kdjdate
             GridView2.DataBind()
 
 
-            ' Only these six options store rows. Options that only have a connection case store
-            ' nothing.
+            ' Only these six options store rows. Options that only have a connection case stopped
+            ' at the prompt of the query Select above.
             Select Case DropDownList2.Text
                 Case "十日融資減少張數"
                     ' Cells are read by index, so the grid's columns must stay in the SELECT
@@ -254,6 +255,7 @@ Partial Public Class kdjdate
             End Select
         Catch ex As Exception
             ' 處理例外
+            Throw
         Finally
 
             ' 關閉資料庫連線
@@ -262,8 +264,7 @@ Partial Public Class kdjdate
             If ds IsNot Nothing Then ds.Dispose()
 
         End Try
-        ' This line runs after every call, including one that failed in the Try block or hit a
-        ' Case Else prompt.
+        ' This line runs only after the chosen rows were read and stored.
         Response.Write("SQL:" & DropDownList2.Text & " 單天的資料新增成功")
 
 

@@ -63,6 +63,19 @@ Public Class KdjdateTests
         Assert.Equal({"12|聯電|2|7|20220303", "11|台積電|5|3|20220303"}, Rows("poem1_stock11", "SELECT 識別碼, 股票名稱, 集中度五日, 集中度一日, 日期 FROM poema150_test"))
         b.Click("Button21", Pick("投信連買"))
         Assert.Equal({"鴻海2317|70|3|20220303", "台積電2330|60|1|20220303", "台塑1301|5|-2|20220303"}, Rows("poem1_stock11", "SELECT name1, mail1, word1, 時間戳記 FROM poema150_onlyInvestment ORDER BY 識別碼"))
+        ' A screen with no single-day query, or a threshold that is not a number, is not reported as saved.
+        Dim shown = b.Html
+        b.Click("Button21", New Dictionary(Of String, String) From {{"外資買超", "abc"}})
+        Assert.Equal(500, CInt(b.Response.StatusCode))
+        b.Html = shown
+        b.Click("Button21", Pick("成交金額"))
+        Assert.DoesNotContain("新增成功", b.Html)
+        ' The holding-ratio screens rank and store the entries of their own catalog's poem table.
+        Db.Seed("poem1_stock9", "poem", "name1, word1, 時間戳記", {"聯電2303", 4, 20220301}, {"台積電2330", 5, 20220301}, {"台積電2330", 3, 20220301}, {"鴻海2317", 9, 20220302})
+        Db.Exec("poem1_stock9", "DELETE FROM poem_wrtable")
+        b = Opened()
+        b.Click("Button19", New Dictionary(Of String, String) From {{"DropDownList2", "投信持股比率"}, {"起", "20220301"}, {"迄", "20220301"}, {"topvalue", "2"}})
+        Assert.Equal({"台積電2330|8|1|20220301", "聯電2303|4|2|20220301"}, Rows("poem1_stock9", "SELECT name1, mail1, word1, 時間戳記 FROM poem_wrtable"))
     End Sub
 
     <Fact>
