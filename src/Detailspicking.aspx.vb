@@ -6,9 +6,9 @@ Public Class Detailspicking
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not Page.IsPostBack Then
             ' Runs only on first load so edits survive postbacks; it takes the second cell of each
-            ' grid's first row and throws if either grid has no rows.
-            month.Text = GridViewincome.Rows(0).Cells(1).Text
-            season.Text = GridViewfinance.Rows(0).Cells(1).Text
+            ' grid's first row, and leaves the box empty if that grid has no rows.
+            If GridViewincome.Rows.Count > 0 Then month.Text = GridViewincome.Rows(0).Cells(1).Text
+            If GridViewfinance.Rows.Count > 0 Then season.Text = GridViewfinance.Rows(0).Cells(1).Text
         End If
     End Sub
 

@@ -8,10 +8,10 @@ Public Class averagepicking
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' This runs only on the first request, so postbacks keep any period the user typed. Row 0
-        ' of each grid supplies the period, and an empty grid throws here.
+        ' of each grid supplies the period, and an empty grid leaves its box empty.
         If Page.IsPostBack = False Then
-            month.Text = GridViewincome.Rows(0).Cells(1).Text
-            season.Text = GridViewfinance.Rows(0).Cells(1).Text
+            If GridViewincome.Rows.Count > 0 Then month.Text = GridViewincome.Rows(0).Cells(1).Text
+            If GridViewfinance.Rows.Count > 0 Then season.Text = GridViewfinance.Rows(0).Cells(1).Text
         End If
 
     End Sub

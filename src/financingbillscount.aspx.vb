@@ -16,10 +16,10 @@ Public Class financingbillscount
             ' This default is set only on the first request; Button3 replaces it, and Button148
             ' sends whatever is stored here to sp_readwin_one.
             Session("名稱") = "台積電"
-            ' Assumes both grids already hold at least one row on the first request; an empty grid
-            ' makes Rows(0) throw. Cell 1 of the first row becomes the default month and season.
-            month.Text = GridViewincome.Rows(0).Cells(1).Text
-            season.Text = GridViewfinance.Rows(0).Cells(1).Text
+            ' An empty grid leaves its box empty on the first request. Cell 1 of the first row
+            ' becomes the default month and season.
+            If GridViewincome.Rows.Count > 0 Then month.Text = GridViewincome.Rows(0).Cells(1).Text
+            If GridViewfinance.Rows.Count > 0 Then season.Text = GridViewfinance.Rows(0).Cells(1).Text
         End If
     End Sub
 
@@ -239,10 +239,10 @@ Public Class financingbillscount
     End Sub
 
     Protected Sub Button93_Click(sender As Object, e As EventArgs) Handles Button93.Click
+        If Not IsNumeric(TextBox11.Text) OrElse CInt(TextBox11.Text) < 1 Then Exit Sub
 
         GridView2.AllowPaging = True
-        ' TextBox11 is converted implicitly; non-numeric text throws InvalidCastException, and a
-        ' value below 1 is rejected by PageSize.
+        ' Text that is not a number of at least 1 leaves the paging as it was.
         GridView2.PageSize = TextBox11.Text
         GridView2.AllowPaging = True
         GridView2.PageSize = TextBox11.Text

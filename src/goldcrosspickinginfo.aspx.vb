@@ -8,10 +8,10 @@ Partial Public Class goldcrosspickinginfo
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not Page.IsPostBack Then
             ' Month and season are pre-filled from the first row of the income and finance grids
-            ' only on the first request, so postbacks keep what the user typed. Both grids need a
-            ' row here, or Rows(0) throws.
-            month.Text = GridViewincome.Rows(0).Cells(1).Text
-            season.Text = GridViewfinance.Rows(0).Cells(1).Text
+            ' only on the first request, so postbacks keep what the user typed. A grid with no row
+            ' leaves its box empty.
+            If GridViewincome.Rows.Count > 0 Then month.Text = GridViewincome.Rows(0).Cells(1).Text
+            If GridViewfinance.Rows.Count > 0 Then season.Text = GridViewfinance.Rows(0).Cells(1).Text
         End If
     End Sub
 
@@ -190,8 +190,9 @@ Partial Public Class goldcrosspickinginfo
     End Sub
 
     Protected Sub Button93_Click(sender As Object, e As EventArgs) Handles Button93.Click
+        If Not IsNumeric(TextBox11.Text) OrElse CInt(TextBox11.Text) < 1 Then Exit Sub
         GridView2.AllowPaging = True
-        ' CInt throws on empty or non-numeric text, and the grid rejects a page size below 1.
+        ' Text that is not a number of at least 1 leaves the paging as it was.
         GridView2.PageSize = CInt(TextBox11.Text)
         GridView2.AllowPaging = True
         GridView2.PageSize = CInt(TextBox11.Text)
@@ -529,8 +530,8 @@ WHERE          (日期 =
         Dim stocknumber As String = ""
         stocknumber = Trim(GridViewone.SelectedRow.Cells(2).Text)
         stockname = GridViewone.SelectedRow.Cells(1).Text
-        Session("stockno") = Trim(GridViewone.SelectedRow.Cells(3).Text)
-        Session("stockname") = GridViewone.SelectedRow.Cells(2).Text
+        Session("stockno") = Trim(GridViewone.SelectedRow.Cells(2).Text)
+        Session("stockname") = GridViewone.SelectedRow.Cells(1).Text
         HyperLink41.Text = "點我看" & stockname & "理財寶線型"
         HyperLink41.NavigateUrl = "https://www.cmoney.tw/finance/technicalanalysis.aspx?s=" & stocknumber
         HyperLink42.Text = "點我看" & stockname & "股狗網線型"

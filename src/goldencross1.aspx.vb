@@ -16,10 +16,10 @@ Public Class goldencross1
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not Page.IsPostBack Then
             ' This runs only on the first request, so later postbacks keep whatever the user typed
-            ' into month and season. It reads the first data row, so it throws if either grid
-            ' comes back empty.
-            month.Text = GridViewincome.Rows(0).Cells(1).Text
-            season.Text = GridViewfinance.Rows(0).Cells(1).Text
+            ' into month and season. It reads the first data row; a grid that comes back empty
+            ' leaves its box empty.
+            If GridViewincome.Rows.Count > 0 Then month.Text = GridViewincome.Rows(0).Cells(1).Text
+            If GridViewfinance.Rows.Count > 0 Then season.Text = GridViewfinance.Rows(0).Cells(1).Text
         End If
 
 
@@ -215,9 +215,9 @@ Public Class goldencross1
     End Sub
     '顯示TextBox11設定筆數
     Protected Sub Button93_Click(sender As Object, e As EventArgs) Handles Button93.Click
+        If Not IsNumeric(TextBox11.Text) OrElse CInt(TextBox11.Text) < 1 Then Exit Sub
         GridView2.AllowPaging = True
-        ' TextBox11 must hold a whole number of at least 1. CType throws on other text, and
-        ' GridView rejects a PageSize below 1.
+        ' Text that is not a number of at least 1 leaves the paging as it was.
         GridView2.PageSize = CType(TextBox11.Text, Integer)
         GridView2.AllowPaging = True
         GridView2.PageSize = CType(TextBox11.Text, Integer)

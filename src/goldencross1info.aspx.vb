@@ -18,10 +18,9 @@ Public Class goldencross1info
         ' season.
         If Not Page.IsPostBack Then
 
-            ' This needs at least one row in GridViewincome and GridViewfinance; an empty grid
-            ' makes Rows(0) throw.
-            month.Text = GridViewincome.Rows(0).Cells(1).Text
-            season.Text = GridViewfinance.Rows(0).Cells(1).Text
+            ' An empty GridViewincome or GridViewfinance leaves its box empty.
+            If GridViewincome.Rows.Count > 0 Then month.Text = GridViewincome.Rows(0).Cells(1).Text
+            If GridViewfinance.Rows.Count > 0 Then season.Text = GridViewfinance.Rows(0).Cells(1).Text
 
         End If
 
@@ -237,8 +236,9 @@ Public Class goldencross1info
     End Sub
 
     Protected Sub Button93_Click(sender As Object, e As EventArgs) Handles Button93.Click
+        If Not IsNumeric(TextBox11.Text) OrElse CInt(TextBox11.Text) < 1 Then Exit Sub
         GridView2.AllowPaging = True
-        ' CInt throws on non-numeric text, and GridView rejects a PageSize below 1.
+        ' Text that is not a number of at least 1 leaves the paging as it was.
         GridView2.PageSize = CInt(TextBox11.Text)
         GridView2.AllowPaging = True
         GridView2.PageSize = CInt(TextBox11.Text)

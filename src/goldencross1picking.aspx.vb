@@ -11,13 +11,12 @@ Public Class goldencross1picking
 
     ''' <summary>
     ''' Fills the month and season boxes only on the first request, so postbacks keep what the user
-    ''' typed. Rows(0) throws ArgumentOutOfRangeException if either grid has no rows, and then the
-    ''' page does not load.
+    ''' typed. A grid with no rows leaves its box empty.
     ''' </summary>
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Page.IsPostBack = False Then
-            Me.month.Text = GridViewincome.Rows(0).Cells(1).Text
-            Me.season.Text = GridViewfinance.Rows(0).Cells(1).Text
+            If GridViewincome.Rows.Count > 0 Then Me.month.Text = GridViewincome.Rows(0).Cells(1).Text
+            If GridViewfinance.Rows.Count > 0 Then Me.season.Text = GridViewfinance.Rows(0).Cells(1).Text
         End If
 
     End Sub
@@ -237,10 +236,9 @@ Public Class goldencross1picking
     End Sub
 
     Protected Sub Button93_Click(sender As Object, e As EventArgs) Handles Button93.Click
+        If Not IsNumeric(Me.TextBox11.Text) OrElse CInt(Me.TextBox11.Text) < 1 Then Exit Sub
         Me.GridView2.AllowPaging = True
-        ' TextBox11 is converted to Integer implicitly. Non-numeric text throws
-        ' InvalidCastException, and a value below 1 makes PageSize throw
-        ' ArgumentOutOfRangeException.
+        ' Text that is not a number of at least 1 leaves the paging as it was.
         Me.GridView2.PageSize = Me.TextBox11.Text
         Me.GridView2.AllowPaging = True
         Me.GridView2.PageSize = Me.TextBox11.Text

@@ -12,11 +12,11 @@ Public Class goldencrosspicking
 
     Protected Sub Page_Load(sender As Object, e As EventArgs) Handles Me.Load
         If Page.IsPostBack = False Then
-            ' Only on the first request, so a postback keeps whatever the user typed. Both grids
-            ' must have at least one row, or Rows(0) throws. The value comes from cell 1, so the
-            ' grids' column order matters.
-            month.Text = GridViewincome.Rows(0).Cells(1).Text
-            season.Text = GridViewfinance.Rows(0).Cells(1).Text
+            ' Only on the first request, so a postback keeps whatever the user typed. A grid with
+            ' no row leaves its box empty. The value comes from cell 1, so the grids' column order
+            ' matters.
+            If GridViewincome.Rows.Count > 0 Then month.Text = GridViewincome.Rows(0).Cells(1).Text
+            If GridViewfinance.Rows.Count > 0 Then season.Text = GridViewfinance.Rows(0).Cells(1).Text
             '季報最新一季
         End If
     End Sub
@@ -213,10 +213,10 @@ Public Class goldencrosspicking
 
 
     Protected Sub Button93_Click(sender As Object, e As EventArgs) Handles Button93.Click
+        If Not IsNumeric(TextBox11.Text) OrElse CInt(TextBox11.Text) < 1 Then Exit Sub
 
         GridView2.AllowPaging = True
-        ' TextBox11 is converted to Integer. Non-numeric text throws, and GridView rejects a page
-        ' size below 1.
+        ' Text that is not a number of at least 1 leaves the paging as it was.
         GridView2.PageSize = TextBox11.Text
         GridView2.AllowPaging = True
         GridView2.PageSize = TextBox11.Text

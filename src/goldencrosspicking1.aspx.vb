@@ -15,10 +15,9 @@ Public Class goldencrosspicking1
         If Page.IsPostBack = False Then
 
             ' Runs only on the first request. Later postbacks keep whatever the boxes hold.
-            ' Rows(0) needs at least one row in each grid, and an empty grid throws here. Cells(1)
-            ' is the second column.
-            month.Text = GridViewincome.Rows(0).Cells(1).Text
-            season.Text = GridViewfinance.Rows(0).Cells(1).Text
+            ' An empty grid leaves its box empty. Cells(1) is the second column.
+            If GridViewincome.Rows.Count > 0 Then month.Text = GridViewincome.Rows(0).Cells(1).Text
+            If GridViewfinance.Rows.Count > 0 Then season.Text = GridViewfinance.Rows(0).Cells(1).Text
 
         End If
 
@@ -239,9 +238,9 @@ Public Class goldencrosspicking1
     End Sub
 
     Protected Sub Button93_Click(sender As Object, e As EventArgs) Handles Button93.Click
+        If Not IsNumeric(TextBox11.Text) OrElse CInt(TextBox11.Text) < 1 Then Exit Sub
         GridView2.AllowPaging = True
-        ' CInt throws on empty or non-numeric text, and the grid rejects a PageSize below 1.
-        ' TextBox11 must therefore hold a whole number of at least 1.
+        ' Text that is not a number of at least 1 leaves the paging as it was.
         GridView2.PageSize = CInt(TextBox11.Text)
         GridView2.AllowPaging = True
         GridView2.PageSize = CInt(TextBox11.Text)

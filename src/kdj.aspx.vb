@@ -14,14 +14,14 @@ Public Class kdj
     ''' <summary>
     ''' Runs only on the first request. It gives Session("名稱") a default so Button148 has a name
     ''' before Button3 is ever clicked. It then copies the second cell of the first row of the
-    ''' income and finance grids into the month and season boxes. Rows(0) throws if either grid
-    ''' holds no rows at this point, and Cells(1) needs at least two columns.
+    ''' income and finance grids into the month and season boxes. A grid with no rows at this point
+    ''' leaves its box empty, and Cells(1) needs at least two columns.
     ''' </summary>
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not Page.IsPostBack Then
             Session("名稱") = "台積電"
-            month.Text = GridViewincome.Rows(0).Cells(1).Text
-            season.Text = GridViewfinance.Rows(0).Cells(1).Text
+            If GridViewincome.Rows.Count > 0 Then month.Text = GridViewincome.Rows(0).Cells(1).Text
+            If GridViewfinance.Rows.Count > 0 Then season.Text = GridViewfinance.Rows(0).Cells(1).Text
 
         End If
 
@@ -244,11 +244,10 @@ Public Class kdj
     End Sub
 
     ''' <summary>
-    ''' TextBox11.Text is converted to Integer implicitly. Non-numeric text throws
-    ''' InvalidCastException, and a value below 1 makes the PageSize setter throw
-    ''' ArgumentOutOfRangeException.
+    ''' Text in TextBox11 that is not a number of at least 1 leaves the paging as it was.
     ''' </summary>
     Protected Sub Button93_Click(sender As Object, e As EventArgs) Handles Button93.Click
+        If Not IsNumeric(TextBox11.Text) OrElse CInt(TextBox11.Text) < 1 Then Exit Sub
         If 不顯示.Checked = True Then
             GridViewone.AllowPaging = True
             GridViewone.PageSize = TextBox11.Text

@@ -5,10 +5,10 @@ Public Class mainchips
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Runs only on first load, so postbacks keep any edits. Reads cell 1 of each grid's first
-        ' row; an empty result has no row 0 and throws.
+        ' row; an empty result leaves its box empty.
         If Not Page.IsPostBack Then
-            month.Text = GridViewincome.Rows(0).Cells(1).Text
-            season.Text = GridViewfinance.Rows(0).Cells(1).Text
+            If GridViewincome.Rows.Count > 0 Then month.Text = GridViewincome.Rows(0).Cells(1).Text
+            If GridViewfinance.Rows.Count > 0 Then season.Text = GridViewfinance.Rows(0).Cells(1).Text
         End If
 
     End Sub

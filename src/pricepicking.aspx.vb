@@ -14,16 +14,15 @@ Public Class pricepicking
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
-        ' This runs only on the first request. Rows(0) assumes GridViewincome and GridViewfinance
-        ' each already hold a row here; if either has none, the indexer throws
-        ' ArgumentOutOfRangeException.
+        ' This runs only on the first request. If GridViewincome or GridViewfinance holds no row
+        ' here, its box stays empty.
         If Page.IsPostBack = False Then
 
             ' Seeds 名稱 so Button148 and Button137 have a name before Button3 has ever been
             ' pressed.
             Session("名稱") = "台積電"
-            month.Text = GridViewincome.Rows(0).Cells(1).Text
-            season.Text = GridViewfinance.Rows(0).Cells(1).Text
+            If GridViewincome.Rows.Count > 0 Then month.Text = GridViewincome.Rows(0).Cells(1).Text
+            If GridViewfinance.Rows.Count > 0 Then season.Text = GridViewfinance.Rows(0).Cells(1).Text
         End If
     End Sub
     ''' <summary>
@@ -245,10 +244,10 @@ Public Class pricepicking
     End Sub
 
     ''' <summary>
-    ''' TextBox11 must hold a whole number of at least 1. Text CInt cannot convert throws
-    ''' InvalidCastException, and PageSize rejects values below 1 with ArgumentOutOfRangeException.
+    ''' Text in TextBox11 that is not a number of at least 1 leaves the paging as it was.
     ''' </summary>
     Protected Sub Button93_Click(sender As Object, e As EventArgs) Handles Button93.Click
+        If Not IsNumeric(TextBox11.Text) OrElse CInt(TextBox11.Text) < 1 Then Exit Sub
         If 不顯示.Checked = True Then
             GridViewone.AllowPaging = True
             GridViewone.PageSize = CInt(TextBox11.Text)

@@ -8,14 +8,14 @@ Partial Public Class pricepicking2
 
     ''' <summary>
     ''' Runs only on the first request, so the text boxes keep what the user typed on later posts.
-    ''' Rows(0) throws if either grid has no rows.
+    ''' A grid with no rows leaves its box empty.
     ''' </summary>
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not Page.IsPostBack Then
             ' Sets a fixed default stock name for the first view.
             Session("名稱") = "台積電"
-            month.Text = GridViewincome.Rows(0).Cells(1).Text
-            season.Text = GridViewfinance.Rows(0).Cells(1).Text
+            If GridViewincome.Rows.Count > 0 Then month.Text = GridViewincome.Rows(0).Cells(1).Text
+            If GridViewfinance.Rows.Count > 0 Then season.Text = GridViewfinance.Rows(0).Cells(1).Text
             計算日期() '這是月資料
         End If
 

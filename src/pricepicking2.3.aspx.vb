@@ -21,8 +21,9 @@ Partial Public Class pricepicking2
     End Sub
 
     Protected Sub Button93_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button93.Click
+        If Not IsNumeric(TextBox11.Text) OrElse CInt(TextBox11.Text) < 1 Then Exit Sub
         GridView2.AllowPaging = True '開啟分頁
-        ' CInt throws on empty or non-numeric text, and PageSize rejects values below 1.
+        ' Text that is not a number of at least 1 leaves the paging as it was.
         GridView2.PageSize = CInt(TextBox11.Text)
         GridView2.AllowPaging = True '開啟分頁
         GridView2.PageSize = CInt(TextBox11.Text)
@@ -169,8 +170,9 @@ order by X軸 asc"
 
     ''' <summary>
     ''' Only a value that exists in the list and contains none of ; ' - / ( ) , is returned, because
-    ''' the result is pasted into the ORDER BY text, not passed as a parameter. Anything else throws
-    ''' ArgumentException, with the list's ID as the parameter name.
+    ''' the result is pasted into the SQL text (ORDER BY, or myselfselect's joined table), not passed
+    ''' as a parameter. Anything else throws ArgumentException, with the list's ID as the parameter
+    ''' name.
     ''' </summary>
     Private Function SortColumn(ByVal list As ListControl) As String
         Dim item As ListItem = list.Items.FindByValue(list.SelectedValue)

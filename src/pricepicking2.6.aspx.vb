@@ -45,7 +45,7 @@ order by X軸 asc"
                             三週庫存比率, 四週庫存比率, 五週庫存比率, 六週庫存比率, 七週庫存比率, 近二期增幅, 近三期增幅, 近四期增幅, 
                             近五期增幅, 近六期增幅, 近七期增幅, 最新週, 資使用率, 資使用率黃金交叉次數, 券使用率, 券使用率黃金交叉次數, 
                             券資比, 券資比黃金交叉次數, 產業分類, 交易所分類, 股本億, 日期
-FROM              winnew as a1  INNER JOIN " & DropDownList3.SelectedValue & " as a2 ON a1.股票代號 = a2.代號
+FROM              winnew as a1  INNER JOIN " & SortColumn(DropDownList3) & " as a2 ON a1.股票代號 = a2.代號
 ORDER BY   a1.均價黃金交叉次數 DESC, a1.均量黃金交叉次數 DESC, a1.macd DESC"
 
 

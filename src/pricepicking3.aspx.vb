@@ -24,10 +24,10 @@ Public Class pricepicking3
             ' Default name used by chart titles and Button148 until a row is selected or Button3
             ' is clicked.
             Session("名稱") = "台積電"
-            ' GridViewincome and GridViewfinance must already hold at least one row here; Rows(0)
-            ' throws on an empty grid. Cells(1) is the second column.
-            month.Text = GridViewincome.Rows(0).Cells(1).Text
-            season.Text = GridViewfinance.Rows(0).Cells(1).Text
+            ' An empty GridViewincome or GridViewfinance leaves its box empty. Cells(1) is the
+            ' second column.
+            If GridViewincome.Rows.Count > 0 Then month.Text = GridViewincome.Rows(0).Cells(1).Text
+            If GridViewfinance.Rows.Count > 0 Then season.Text = GridViewfinance.Rows(0).Cells(1).Text
             計算日期()
         End If
     End Sub
@@ -256,10 +256,10 @@ Public Class pricepicking3
     End Sub
 
     Protected Sub Button93_Click(sender As Object, e As EventArgs) Handles Button93.Click
+        If Not IsNumeric(TextBox11.Text) OrElse CInt(TextBox11.Text) < 1 Then Exit Sub
         If 不顯示.Checked = True Then
             GridViewone.AllowPaging = True
-            ' CInt throws on blank or non-numeric text, and GridView throws when PageSize is set
-            ' below 1.
+            ' Text that is not a number of at least 1 leaves the paging as it was.
             GridViewone.PageSize = CInt(TextBox11.Text)
             GridViewone.AllowPaging = True
             GridViewone.PageSize = CInt(TextBox11.Text)

@@ -11,10 +11,10 @@ Partial Public Class pricepicking4
             ' Sets the default stock name only on first load. Later selections set stockname and
             ' stockno instead, and Button3 overwrites this key from TextBox1.
             Session("名稱") = "台積電"
-            ' Takes the first row of each report grid as the latest period. An empty grid throws
-            ' here, on first load.
-            month.Text = GridViewincome.Rows(0).Cells(1).Text
-            season.Text = GridViewfinance.Rows(0).Cells(1).Text
+            ' Takes the first row of each report grid as the latest period. An empty grid leaves
+            ' its box empty.
+            If GridViewincome.Rows.Count > 0 Then month.Text = GridViewincome.Rows(0).Cells(1).Text
+            If GridViewfinance.Rows.Count > 0 Then season.Text = GridViewfinance.Rows(0).Cells(1).Text
 
             計算日期()
         End If

@@ -147,10 +147,10 @@ Partial Public Class pricepicking4
     End Sub
 
     Protected Sub Button93_Click(sender As Object, e As EventArgs) Handles Button93.Click
+        If Not IsNumeric(TextBox11.Text) OrElse CInt(TextBox11.Text) < 1 Then Exit Sub
 
         GridView2.AllowPaging = True
-        ' A non-numeric entry throws InvalidCastException, and a value below 1 makes the PageSize
-        ' setter throw.
+        ' Text that is not a number of at least 1 leaves the paging as it was.
         GridView2.PageSize = CType(TextBox11.Text, Integer)
 
 

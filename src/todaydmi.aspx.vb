@@ -5,12 +5,12 @@ Public Class todaydmi
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not Page.IsPostBack Then
 
-            ' Page_Load reads both report periods from the first row of their grids, so each grid
-            ' must return at least one row; Rows(0) throws on an empty grid. This runs only on the
-            ' first request, so values the user types into month and season survive postbacks.
-            month.Text = GridViewincome.Rows(0).Cells(1).Text
+            ' Page_Load reads both report periods from the first row of their grids; an empty grid
+            ' leaves its box empty. This runs only on the first request, so values the user types
+            ' into month and season survive postbacks.
+            If GridViewincome.Rows.Count > 0 Then month.Text = GridViewincome.Rows(0).Cells(1).Text
 
-            season.Text = GridViewfinance.Rows(0).Cells(1).Text
+            If GridViewfinance.Rows.Count > 0 Then season.Text = GridViewfinance.Rows(0).Cells(1).Text
 
 
         End If
@@ -201,9 +201,9 @@ Public Class todaydmi
     End Sub
 
     Protected Sub Button93_Click(sender As Object, e As EventArgs) Handles Button93.Click
+        If Not IsNumeric(TextBox11.Text) OrElse CInt(TextBox11.Text) < 1 Then Exit Sub
         GridView2.AllowPaging = True
-        ' TextBox11 must hold an integer of at least 1. CInt throws on other text, and
-        ' GridView.PageSize rejects values below 1.
+        ' Text that is not a number of at least 1 leaves the paging as it was.
         GridView2.PageSize = CInt(TextBox11.Text)
         GridView2.AllowPaging = True
         GridView2.PageSize = CInt(TextBox11.Text)

@@ -408,9 +408,10 @@ WHERE          (日期 >= @startdate) AND (股票名稱 = @name)"
         End If
     End Sub
     Protected Sub Button93_Click(sender As Object, e As EventArgs) Handles Button93.Click
+        If Not IsNumeric(TextBox11.Text) OrElse CInt(TextBox11.Text) < 1 Then Exit Sub
         If 不顯示.Checked = True Then
             GridViewone.AllowPaging = True
-            ' CInt throws on a non-numeric entry, and GridView.PageSize rejects values below 1.
+            ' Text that is not a number of at least 1 leaves the paging as it was.
             GridViewone.PageSize = CInt(TextBox11.Text)
             GridViewone.AllowPaging = True
             GridViewone.PageSize = CInt(TextBox11.Text)

@@ -10,10 +10,10 @@ Partial Public Class winnewdatechart
 
             ' Set only on first load, so a postback keeps whatever Button3 stored.
             Session("名稱") = "台積電"
-            ' Cells(1) is the second column of the first row. Rows(0) throws if the grid has no
-            ' rows.
-            month.Text = GridViewincome.Rows(0).Cells(1).Text
-            season.Text = GridViewfinance.Rows(0).Cells(1).Text
+            ' Cells(1) is the second column of the first row. A grid with no rows leaves its box
+            ' empty.
+            If GridViewincome.Rows.Count > 0 Then month.Text = GridViewincome.Rows(0).Cells(1).Text
+            If GridViewfinance.Rows.Count > 0 Then season.Text = GridViewfinance.Rows(0).Cells(1).Text
             Dim comm As String = ""
 
             ' Takes the earliest 時間戳記 among the 33000 rows with the highest 識別碼. If the view holds

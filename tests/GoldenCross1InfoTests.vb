@@ -28,6 +28,14 @@ Public Class GoldenCross1InfoTests
         b.Get(Page)
         Assert.Equal("202203", b.Field("month"))
         Assert.Equal("202201", b.Field("season"))
+        ' With no income or finance row yet, every page that fills these boxes still opens, with them empty.
+        Db.Exec("stockchangedate", "DELETE FROM incomesum; DELETE FROM financesum")
+        For Each p In {"Detailspicking", "averagepicking", "financingbillscount", "goldcrosspickinginfo", "goldencross1", "goldencross1info", "goldencross1picking", "goldencrosspicking", "goldencrosspicking1",
+                       "kdj", "mainchips", "pricepicking", "pricepicking1", "pricepicking2", "pricepicking3", "pricepicking4", "todaydmi", "winnewdatechart"}
+            b.Get(p & ".aspx")
+            Assert.True(b.Response.IsSuccessStatusCode, p)
+            Assert.Equal({"", ""}, {b.Field("month"), b.Field("season")})
+        Next
     End Sub
 
     <Fact>

@@ -218,6 +218,11 @@ Public Class PricepickingChartTests
             b.Get(p)
             b.Click("Button93", New Dictionary(Of String, String) From {{"TextBox11", "3"}})
             Assert.Equal({"聯電", "鴻海", "台積電"}, b.Column("GridView2", 1))
+            ' An empty or zero size keeps the pages as they were.
+            For Each size In {"", "0"}
+                b.Click("Button93", New Dictionary(Of String, String) From {{"TextBox11", size}})
+                Assert.Equal({"聯電", "鴻海", "台積電"}, b.Column("GridView2", 1))
+            Next
             b.Click("Button87")
             Assert.Equal(10, b.Grid("GridView2").Count)
             b.Click("Button88")
